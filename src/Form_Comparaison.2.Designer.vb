@@ -1,0 +1,51 @@
+Partial Class Form_Comparaison
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripButton5 As ToolStripButton
+    Friend WithEvents SupprimerLesLignesSANSLaMêmesValeursToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SupprimerLesLignesAvecLesMêmesValeursToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As ToolStripSeparator
+    Friend WithEvents SupprimerLesLignesSélectionnéeToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SupprimerLesCellulesNonSélectionnéesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator21 As ToolStripSeparator
+    Friend WithEvents CorrigerLensembleDesErreursSélectionnéesToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem_DWG2 As ToolStripMenuItem
+    Friend WithEvents ContextMenuStrip_clique_droit__DWG2 As ContextMenuStrip
+    Friend WithEvents DataGridView_DWG2 As DataGridView
+    Friend WithEvents ToolStripButton_verifier As ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As ToolStripSeparator
+    Friend WithEvents VérifierTenantDWG1Colonne2ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents TabPage_Parametre As TabPage
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Label12 As Label
+    Friend WithEvents Label11 As Label
+    Friend WithEvents Label10 As Label
+    Friend WithEvents Button_open_file_2 As Button
+    Friend WithEvents Label9 As Label
+    Friend WithEvents Label7 As Label
+    Friend WithEvents Button_importer_att_fichier_2 As Button
+    Friend WithEvents Button_actualiser_fichier_1 As Button
+    Friend WithEvents Label_Nbr_fichier_2 As Label
+    Friend WithEvents Label_Nbr_fichier_1 As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents Button_reinitialialiser As Button
+    Friend WithEvents Label6 As Label
+    Friend WithEvents CheckedListBox_liste_bloc_DWG2 As CheckedListBox
+    Friend WithEvents CheckedListBox_liste_bloc_DWG1 As CheckedListBox
+    Friend WithEvents Button_analyser_parametre As Button
+    Friend WithEvents Label8 As Label
+    Friend WithEvents ListBox_vérification As ListBox
+    Friend WithEvents ListBox_carnet_cables As ListBox
+    Friend WithEvents Label_descipriotn As Label
+    Friend WithEvents RichTextBox_commentaire As RichTextBox
+    Friend WithEvents Button_save_as_plugin As Button
+    Friend WithEvents Button_Ajouter_ligne As Button
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Button_save_plugin As Button
+    Friend WithEvents Label5 As Label
+    Friend WithEvents DataGridView_correspondance As DataGridView
+    Friend WithEvents Column_Unique As DataGridViewCheckBoxColumn
+    Friend WithEvents Column_attributs_DWG1 As DataGridViewTextBoxColumn
+    Friend WithEvents Column_attributs_DWG2 As DataGridViewTextBoxColumn
+    Friend WithEvents VérifierDoublonsDWG2ToolStripMenuItem As ToolStripMenuItem
+End Class

@@ -1,0 +1,53 @@
+Partial Class Form_Comparaison
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SupprimerLesCâblesIntrouvableDWG2ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SupprimerLesCâblesIntrouvableDWG1ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ActualiserLeDWG2ÀChaqueVérificationToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ActualiserLeDWG1ÀChaqueOuvertureDeFichierToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OptionsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents VérifierDoublonsDWG1ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ContinuerVérificationToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OuvrirPlusieursFichiersToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripDropDownButton1 As ToolStripDropDownButton
+    Friend WithEvents ToolStripSeparator22 As ToolStripSeparator
+    Friend WithEvents ToolStripButton_actualiser_tableau_verif As ToolStripButton
+    Friend WithEvents ToolStripSeparator18 As ToolStripSeparator
+    Friend WithEvents ToolStripButton_effacer_tableau_verif As ToolStripButton
+    Friend WithEvents ToolStripSeparator10 As ToolStripSeparator
+    Friend WithEvents SaveFileDialog_DRANERO As SaveFileDialog
+    Friend WithEvents OpenFileDialog_DWG As OpenFileDialog
+    Friend WithEvents ToolStripSeparator35 As ToolStripSeparator
+    Friend WithEvents OuvrirToolStripButton_ouvrir_verification As ToolStripButton
+    Friend WithEvents SplitContainer4 As SplitContainer
+    Friend WithEvents SplitContainer3 As SplitContainer
+    Friend WithEvents ToolStrip1 As ToolStrip
+    Friend WithEvents ToolStripLabel2 As ToolStripLabel
+    Friend WithEvents ToolStripButton_save As ToolStripButton
+    Friend WithEvents ToolStripSeparator5 As ToolStripSeparator
+    Friend WithEvents ToolStripButton_actu_tableau As ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents ToolStripButton_tailles_colonnes As ToolStripButton
+    Friend WithEvents ToolStripSeparator7 As ToolStripSeparator
+    Friend WithEvents ToolStripDropDownButton10 As ToolStripDropDownButton
+    Friend WithEvents ToolStripMenuItem_verifier_cable_identique As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator68 As ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem_Verife_doublon As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator28 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator9 As ToolStripSeparator
+    Friend WithEvents ToolStripButton1 As ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+    Friend WithEvents ToolStripButton4 As ToolStripButton
+    Friend WithEvents DataGridView_DWG1 As DataGridView
+    Friend WithEvents ContextMenuStrip_clique_droit__DWG1 As ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem_DWG1 As ToolStripMenuItem
+    Friend WithEvents CorrigerLensembleDesErreursSélectionnéesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator25 As ToolStripSeparator
+    Friend WithEvents SupprimerLesLignesNonSélectionnéesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As ToolStripSeparator
+    Friend WithEvents SupprimerLesLignesSélectionnéesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As ToolStripSeparator
+    Friend WithEvents SupprimerLesLignesAvecLaMêmeValeurToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SupprimerLesLignesSANSLaMêmeValeurToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SplitContainer1 As SplitContainer
+End Class
