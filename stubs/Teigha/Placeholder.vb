@@ -1,0 +1,2 @@
+Namespace Teigha.DatabaseServices
+End Namespace
