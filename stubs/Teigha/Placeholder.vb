@@ -1,2 +1,0 @@
-Namespace Teigha.DatabaseServices
-End Namespace
