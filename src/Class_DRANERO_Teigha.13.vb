@@ -9,6 +9,10 @@ Partial Public Class Class_DRANERO_Teigha
 
     Private handle As SafeHandle
 
+    Public Sub Dispose() Implements IDisposable.Dispose
+        handle?.Dispose()
+    End Sub
+
     ''' <summary>
     ''' Fills the grid with one row per model-space block reference. The import flag is set for the
     ''' duration of the fill and cleared at the end.

@@ -32,7 +32,7 @@ Partial Public Class Class_DRANERO_Teigha
         ' Explorer is opened only when the folder exists, so a failed path does not start a stray
         ' process.
         If System.IO.Directory.Exists(outDir) Then
-            Process.Start("explorer.exe", outDir)
+            Try : Process.Start("explorer.exe", outDir) : Catch ex As System.ComponentModel.Win32Exception : End Try ' sans explorateur (Mono), le dossier n'est pas affiché
         End If
     End Sub
     Public Sub Bloc_forcer_couleur_ByBlock_sauf_hachures(ByRef db As Database)

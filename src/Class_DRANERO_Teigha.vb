@@ -5,6 +5,7 @@ Imports Teigha.Geometry
 Imports Teigha.GraphicsSystem
 Imports Teigha.Runtime
 Imports System.Windows.Forms
+Imports View = Teigha.GraphicsSystem.View
 
 
 Partial Public Class Class_DRANERO_Teigha

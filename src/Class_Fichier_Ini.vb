@@ -96,8 +96,8 @@ Public Class Class_Fichier_Ini
         End If
     End Sub
     Public Function Path_Myplugin_DRANERO_INI() As String
-        ' Ends with a backslash, so callers append the file name directly.
-        Path_Myplugin_DRANERO_INI = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\DRANERO\"
+        ' Ends with the folder separator (a backslash on Windows), so callers append the file name directly.
+        Path_Myplugin_DRANERO_INI = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "DRANERO") & Path.DirectorySeparatorChar
     End Function
     Private Sub Créer_noeud(ByRef XmlDoc As XmlDocument, ByRef element As XmlElement, ByVal Str_TAG As String, ByVal Str_Valeur As String)
         Dim Note As XmlElement = XmlDoc.CreateElement(Str_TAG)

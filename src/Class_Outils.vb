@@ -119,8 +119,8 @@ Public Class Class_Outils
         Dim lignes = MyDataGridView.SelectedCells.Cast(Of DataGridViewCell)().Select(Function(c) c.RowIndex).Distinct().ToList()
         Dim valeurs As New HashSet(Of String)
         If MyDataGridView.Columns.Contains(Str_colonne) Then
-            For Each r In lignes
-                Dim v = MyDataGridView.Item(Str_colonne, r).Value
+            For Each Int_ligne As Integer In lignes
+                Dim v = MyDataGridView.Item(Str_colonne, Int_ligne).Value
                 If v IsNot Nothing AndAlso v.ToString <> "" Then valeurs.Add(v.ToString)
             Next
         End If

@@ -501,7 +501,7 @@ Public Class Class_Parametre_outils_Dossier
         If allLines.Length = 0 Then Return
 
         If Not String.Equals(allLines(0).Trim(), CFG_VERSION_25904, StringComparison.Ordinal) Then
-            Return
+            Throw New IO.InvalidDataException(Lang.R("En-tête du fichier invalide, attendu : ") & CFG_VERSION_25904)
         End If
 
         Dim my_tenant As String = ""

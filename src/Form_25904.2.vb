@@ -137,9 +137,9 @@ Partial Public Class Form_25904
     End Sub
 
     'Color text for each node
-    Private ReadOnly PastelVideo As Color          ' Texte bleu pastel
-    Private ReadOnly PastelCA As Color             ' Texte vert pastel
-    Private ReadOnly PastelIntrus As Color         ' Texte rose pastel
+    Private ReadOnly PastelVideo As Color = Color.FromArgb(204, 229, 255)          ' Texte bleu pastel
+    Private ReadOnly PastelCA As Color = Color.FromArgb(204, 255, 204)             ' Texte vert pastel
+    Private ReadOnly PastelIntrus As Color = Color.FromArgb(255, 204, 204)         ' Texte rose pastel
 
     '--------------------------------------------------------------------
     '  METIER → Treeview

@@ -492,7 +492,7 @@ Partial Public Class Form_25904
     End Sub
 
     '------------Gestion de la fermeture de la fenetre, sauvegarde avant de quitter --------------------------------------------------------------------------------
-    Private Sub Form_25904_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub Form_25904_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If bool_modification_fichier_dwg_en_cours = True Then
             If Not Form_Plugins_CAD_V2.DWG1 = Nothing Then
 
@@ -571,14 +571,12 @@ Partial Public Class Form_25904
 
     Private Sub ToolStripButton_bloc_echelle_DWG_Click(sender As Object, e As EventArgs) Handles ToolStripButton_bloc_echelle_DWG.Click
         ' Chemin vers le fichier DWG à ouvrir (dans le dossier "Resources")
-        Dim dwgPath = IO.Path.Combine(Application.StartupPath, "Resources\BLOCS_ECHELLE.dwg")
+        Dim dwgPath = IO.Path.Combine(Application.StartupPath, "Resources", "BLOCS_ECHELLE.dwg")
 
         ' Vérifier si le fichier existe
         If IO.File.Exists(dwgPath) Then
             ' Ouvrir le fichier DWG avec l'application par défaut
-            Process.Start(New ProcessStartInfo(dwgPath) With {
-            .UseShellExecute = True
-        })
+            Ouvrir_avec_application_associee(dwgPath)
         Else
             MessageBox.Show("Le fichier DWG est introuvable : " & dwgPath)
         End If

@@ -25,7 +25,7 @@ Partial Public Class Form_25904
     Dim Double_echelle As Double
 
 
-    Dim Str_column_Longeur As String
+    Dim Str_column_Longeur As String = "LONGUEUR_ESTIMATIVE"
 
     ''' <summary>
     ''' These must match the grid column names exactly, or the filters and lookups find no cell.
@@ -522,7 +522,7 @@ Partial Public Class Form_25904
                     My_DRANERO_Excel.MAJ_Attribut_dans_excel(DataGridView_BD1, Form_Plugins_CAD_V2.OpenFileDialog_Excel_XLSX.FileName)
                 End Using
                 ' After the update, the workbook is opened with its associated application.
-                Process.Start(Form_Plugins_CAD_V2.OpenFileDialog_Excel_XLSX.FileName)
+                Ouvrir_avec_application_associee(Form_Plugins_CAD_V2.OpenFileDialog_Excel_XLSX.FileName)
             Else
                 MsgBox(Lang.R("Fichier en cours d'utilisation"), vbInformation)
                 Call Form_Plugins_CAD_V2.Maj_texte_information_logiciel(Lang.R("Fichier en cours d'utilisation"), Form_Plugins_CAD_V2.Type_Couleur_texte.Rouge)
@@ -530,6 +530,18 @@ Partial Public Class Form_25904
 
         End If
         '***************************************
+    End Sub
+
+    ''' <summary>
+    ''' Ouvre le fichier avec l'application associée. Sous Mono (Linux), l'ouverture "shell" d'un
+    ''' document échoue toujours : elle passe alors par xdg-open.
+    ''' </summary>
+    Private Sub Ouvrir_avec_application_associee(Str_fichier As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", """" & Str_fichier & """")
+        Else
+            Process.Start(New ProcessStartInfo(Str_fichier) With {.UseShellExecute = True})
+        End If
     End Sub
 
     Private Sub PictureBox_button_afficher_DWG_Click(sender As Object, e As EventArgs) Handles PictureBox_button_afficher_DWG.Click

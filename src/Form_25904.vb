@@ -2,8 +2,13 @@ Imports Plugins_CAD_V2.Form_Plugins_CAD_V2
 Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class Form_25904
     Inherits System.Windows.Forms.Form
+
+    Private components As System.ComponentModel.IContainer
+    Private bool_red As Boolean ' Passe à True au premier message rouge du journal
+    Private Str_Liste_Bloc_DWG_Autres As String = "" ' Liste des blocs à importer, séparés par \
 
     Friend WithEvents Panel2 As System.Windows.Forms.Panel
     Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
@@ -109,7 +114,7 @@ Partial Public Class Form_25904
         Me.RichTextBox_Info_Commande_2.ScrollToCaret()
     End Sub
 
-    Private Sub Form_25904_Load(sender As Object, e As EventArgs)
+    Private Sub Form_25904_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Bool_en_cours_d_importation = True
         ' Assigned before any logging below.

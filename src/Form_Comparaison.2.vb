@@ -24,9 +24,9 @@ Partial Public Class Form_Comparaison
         ' Load_save reads the comment from the second line only and strips line feeds from it, so
         ' line breaks inside the comment do not come back on reload.
         Str_save = Str_save & vbNewLine & RichTextBox_commentaire.Text
-        ' Load_save reads this count before any tagged line. A count of 1 leaves the grid's rows
-        ' as they are; any other count clears the grid and adds that many rows for the DATA lines
-        ' to fill.
+        ' Load_save reads this count before any tagged line. A count of 1 leaves a grid that holds
+        ' one row as it is; otherwise the grid is cleared and that many rows are added for the
+        ' DATA lines to fill.
         Str_save = Str_save & vbNewLine & DataGridView_correspondance.Rows.Count
 
         For i = 0 To CheckedListBox_liste_bloc_DWG1.Items.Count - 1
@@ -112,6 +112,9 @@ Partial Public Class Form_Comparaison
         ' Errors on any line are skipped. This includes DATA lines beyond the number of rows
         ' created from the saved count.
         On Error Resume Next
+        ' Les noms des colonnes du repère unique et les options de comparaison sont définis avant
+        ' toute importation.
+        Maj_parametres()
         If Not Form_Plugins_CAD_V2.DWG1 = Nothing Then
             Using Class_DWG As New Class_DRANERO_Teigha
                 Class_DWG.Liste_Blocks_BD_dans_Checklistbox(CheckedListBox_liste_bloc_DWG1, Form_Plugins_CAD_V2.DWG1, True)
@@ -130,7 +133,8 @@ Partial Public Class Form_Comparaison
 
                 'Charger les commentaires
                 RichTextBox_commentaire.Text = DT_valeur(1).Replace(vbLf, "")
-                If DT_valeur(2).Replace(vbLf, "") = 1 Then
+                ' A count of 1 keeps the grid only when it already holds that one row.
+                If DT_valeur(2).Replace(vbLf, "") = 1 And DataGridView_correspondance.Rows.Count = 1 Then
 
                 Else
                     Dim VALEUR_NOMBRE_LIGNE As Integer = DT_valeur(2).Replace(vbLf, "")

@@ -79,7 +79,7 @@ Partial Public Class Form_Comparaison
         DataGridView_DWG1.Sort(DataGridView_DWG1.Columns("DRANERO-POSITION_Y"), ListSortDirection.Descending)
     End Sub
 
-    Private Sub Dialog_Etude_electrique_USER_Load(sender As Object, e As EventArgs)
+    Private Sub Dialog_Etude_electrique_USER_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Traduction_Form.traduction_Form_Comparaison(Me)
         Form_Plugins_CAD_V2.ToolStripComboBox_Save_DWG.SelectedIndex = 0
         ' With nothing imported, the user is sent to the parameter tab to tick blocks.
@@ -97,8 +97,17 @@ Partial Public Class Form_Comparaison
         bool_en_cours_douverture = False
     End Sub
 
+    ''' <summary>
+    ''' Paramètres de la comparaison : les noms des colonnes du repère unique (la clé construite avec
+    ''' les attributs cochés "Rep. Unique") et les options de comparaison, sans tenir compte des
+    ''' espaces, des majuscules/minuscules, des points et des virgules.
+    ''' </summary>
     Private Sub Maj_parametres()
-
+        STR_VAR_Name_Colonne_REPERE_DWG1 = "DRANERO-REPERE_UNIQUE_DWG1"
+        STR_VAR_Name_Colonne_REPERE_DWG2 = "DRANERO-REPERE_UNIQUE_DWG2"
+        Bool_VAR_VERIFICATION_espaces = True
+        Bool_VAR_VERIFICATION_MINUSCULE = True
+        Bool_VAR_VERIFICATION_VIRGULE = True
     End Sub
 
 
@@ -170,7 +179,7 @@ Partial Public Class Form_Comparaison
         Next
     End Sub
 
-    Private Sub Dialog_Etude_electrique_USER_Closed(sender As Object, e As EventArgs)
+    Private Sub Dialog_Etude_electrique_USER_Closed(sender As Object, e As EventArgs) Handles MyBase.Closed
         Me.DialogResult = DialogResult.OK
     End Sub
 
@@ -218,6 +227,16 @@ Partial Public Class Form_Comparaison
             End If
         End If
         bool_modification_fichier_dwg_en_cours = False
+    End Sub
+
+    ''' <summary>
+    ''' Garde la valeur de la cellule avant la modification de l'utilisateur (str_BD1_value_save_temp),
+    ''' lue ensuite par CellValueChanged.
+    ''' </summary>
+    Private Sub DataGridView_DWG1_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles DataGridView_DWG1.CellValidating
+        If DataGridView_DWG1.Columns(e.ColumnIndex).CellType.FullName <> "System.Windows.Forms.DataGridViewImageCell" Then
+            str_BD1_value_save_temp = DataGridView_DWG1(e.ColumnIndex, e.RowIndex).Value()
+        End If
     End Sub
 
 

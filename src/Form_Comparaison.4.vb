@@ -76,7 +76,7 @@ Partial Public Class Form_Comparaison
     ''' Saves the first drawing, then the second one if it has a file name. If either save fails,
     ''' closing is cancelled and the external text box is kept.
     ''' </summary>
-    Private Sub Dialog_Etude_electrique_USER_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub Dialog_Etude_electrique_USER_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         If Not Form_Plugins_CAD_V2.DWG1 = Nothing Then
             If Not Form_Plugins_CAD_V2.Save_DWG(Form_Plugins_CAD_V2.DWG1, True) Then
                 e.Cancel = True
@@ -259,9 +259,8 @@ Partial Public Class Form_Comparaison
 
             Dim bool_repere_unique_present As Boolean = False
             For x As Integer = 0 To DataGridView_correspondance.Rows.Count - 1
-                ' With exactly one row in the table, that row is not examined, so the check
-                ' reports no unique reference.
-                If DataGridView_correspondance.Rows.Count - 1 = 0 Then
+                ' Every row of the table is examined, a single row included.
+                If DataGridView_correspondance.Rows.Count = 0 Then
                 ElseIf Not DataGridView_correspondance.Item("Column_Unique", x).Value = Nothing Then
                     If Not DataGridView_correspondance.Item("Column_Unique", x).Value.ToString = "" Then
                         ' The cell text is converted to Boolean here, so any text other than a
@@ -378,7 +377,7 @@ Partial Public Class Form_Comparaison
         '//////////////////////////////////////////////////
         bool_annuler_verification = False
 
-        Vérifier_Deux_datagridview(Mydatagridview_DWG1, Mydatagridview_DWG2, STR_REPERE_DWG1, STR_REPERE_DWG2, Str_valeur_unique, Str_nom_colonne_correspondance_DWG1, Str_nom_colonne_correspondance_DWG2)
+        Vérifier_Deux_datagridview(Mydatagridview_DWG1, Mydatagridview_DWG2, STR_REPERE_DWG1, STR_REPERE_DWG2, -1, Str_nom_colonne_correspondance_DWG1, Str_nom_colonne_correspondance_DWG2)
 
         Bool_en_cours_d_importation = True
 

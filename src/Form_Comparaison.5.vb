@@ -584,7 +584,7 @@ Partial Public Class Form_Comparaison
                 ' A changed reference can create or break matches on other rows, so the references
                 ' are rebuilt and the whole grid is rechecked. Any other edit only needs its own
                 ' row rechecked.
-                If Vérifier_si_colonne_repere(DataGridView_DWG1.Columns(e.ColumnIndex).Name) Then
+                If Vérifier_si_colonne_repere(DataGridView_DWG2.Columns(e.ColumnIndex).Name) Then
                     Maj_datagridview_repere_unique(DataGridView_DWG2, DataGridView_correspondance, STR_VAR_Name_Colonne_REPERE_DWG2)
 
                     Vérifier_Deux_datagridview(DataGridView_DWG1,
@@ -613,6 +613,16 @@ Partial Public Class Form_Comparaison
         End If
         bool_modification_fichier_dwg_en_cours = False
 
+    End Sub
+
+    ''' <summary>
+    ''' Garde la valeur de la cellule avant la modification de l'utilisateur (str_BD1_value_save_temp),
+    ''' lue ensuite par CellValueChanged.
+    ''' </summary>
+    Private Sub DataGridView_DWG2_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles DataGridView_DWG2.CellValidating
+        If DataGridView_DWG2.Columns(e.ColumnIndex).CellType.FullName <> "System.Windows.Forms.DataGridViewImageCell" Then
+            str_BD1_value_save_temp = DataGridView_DWG2(e.ColumnIndex, e.RowIndex).Value()
+        End If
     End Sub
     Private Sub DataGridView_Verifications_KeyDown(sender As Object, e As KeyEventArgs) Handles DataGridView_DWG2.KeyDown
         On Error Resume Next

@@ -8,6 +8,7 @@ Imports Teigha.GraphicsInterface
 Imports Teigha.Geometry
 Imports Teigha.Colors
 Imports System.Drawing
+Imports Color = System.Drawing.Color
 
 Partial Public Class Form_Comparaison
     Inherits System.Windows.Forms.Form
@@ -211,7 +212,7 @@ Partial Public Class Form_Comparaison
         ' Rows are cleared first so the import starts from an empty grid. The columns are kept.
         DataGridView_DWG2.Rows.Clear()
         Me.Importation_cables(DWG_TEMP, DataGridView_DWG2, CheckedListBox_liste_bloc_DWG2)
-        Repérerer_deux_datagridivew_pour_synchronisation(DataGridView_DWG1, DataGridView_DWG2, STR_VAR_Name_Colonne_REPERE_DWG1, STR_VAR_Name_Colonne_REPERE_DWG2,, "Column_attributs_DWG1", "Column_attributs_DWG2")
+        Repérerer_deux_datagridivew_pour_synchronisation(DataGridView_DWG1, DataGridView_DWG2, STR_VAR_Name_Colonne_REPERE_DWG1, STR_VAR_Name_Colonne_REPERE_DWG2, Nothing, "Column_attributs_DWG1", "Column_attributs_DWG2")
         ' bool_annuler_verification is reset before every verification call. The transfer handlers
         ' hold it True while they edit cells.
         bool_annuler_verification = False
@@ -349,7 +350,7 @@ Partial Public Class Form_Comparaison
         classe_nettoyage_ligne_incomplete.EffacerLignesSelonCondition(Me.DataGridView_DWG1, Me.STR_VAR_Name_Colonne_REPERE_DWG1, "=", "")
 
         Bool_en_cours_d_importation = False
-        Repérerer_deux_datagridivew_pour_synchronisation(Me.DataGridView_DWG1, Me.DataGridView_DWG2, Me.STR_VAR_Name_Colonne_REPERE_DWG1, Me.STR_VAR_Name_Colonne_REPERE_DWG2,, "Column_attributs_DWG1", "Column_attributs_DWG2")
+        Repérerer_deux_datagridivew_pour_synchronisation(Me.DataGridView_DWG1, Me.DataGridView_DWG2, Me.STR_VAR_Name_Colonne_REPERE_DWG1, Me.STR_VAR_Name_Colonne_REPERE_DWG2, Nothing, "Column_attributs_DWG1", "Column_attributs_DWG2")
     End Sub
 
     Private Sub TestToolStripMenuItem_Click(sender As Object, e As EventArgs)
@@ -373,7 +374,7 @@ Partial Public Class Form_Comparaison
 
     Private Sub Button_definir_carnet_cables_Click(sender As Object, e As EventArgs)
         Me.Importation_cables(My.Forms.Form_Plugins_CAD_V2.DWG1, Me.DataGridView_DWG1, Me.CheckedListBox_liste_bloc_DWG1)
-        Me.Repérerer_deux_datagridivew_pour_synchronisation(Me.DataGridView_DWG1, Me.DataGridView_DWG2, Me.STR_VAR_Name_Colonne_REPERE_DWG1, Me.STR_VAR_Name_Colonne_REPERE_DWG2,, "Column_attributs_DWG1", "Column_attributs_DWG2")
+        Me.Repérerer_deux_datagridivew_pour_synchronisation(Me.DataGridView_DWG1, Me.DataGridView_DWG2, Me.STR_VAR_Name_Colonne_REPERE_DWG1, Me.STR_VAR_Name_Colonne_REPERE_DWG2, Nothing, "Column_attributs_DWG1", "Column_attributs_DWG2")
     End Sub
 
     Private Sub Button_definir_bloc_verification_Click(sender As Object, e As EventArgs)
@@ -466,6 +467,11 @@ Partial Public Class Form_Comparaison
         Me.Vérifier_Deux_datagridview(DataGridView_DWG1, DataGridView_DWG2, STR_VAR_Name_Colonne_REPERE_DWG1, STR_VAR_Name_Colonne_REPERE_DWG2, -1, "Column_attributs_DWG1", "Column_attributs_DWG2")
     End Sub
     Private Sub Button_save_as_plugin_Click(sender As Object, e As EventArgs) Handles Button_save_as_plugin.Click
+        ' Le texte de sauvegarde (Str_save) est recréé puis enregistré dans un fichier DRANERO.
+        Creer_save()
+        If SaveFileDialog_DRANERO.ShowDialog() = DialogResult.OK Then
+            IO.File.WriteAllText(SaveFileDialog_DRANERO.FileName, Str_save)
+        End If
     End Sub
     Private Sub DataGridView_Carnet_Cables_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView_DWG1.CellContentClick
     End Sub
@@ -515,7 +521,7 @@ Partial Public Class Form_Comparaison
     ''' </summary>
     Private Sub SupprimerLesCellulesNonSélectionnéesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SupprimerLesCellulesNonSélectionnéesToolStripMenuItem.Click
         Me.Supprimer_lignes_non_selectione(Me.DataGridView_DWG2)
-        Me.Repérerer_deux_datagridivew_pour_synchronisation(Me.DataGridView_DWG1, Me.DataGridView_DWG2, Me.STR_VAR_Name_Colonne_REPERE_DWG1, Me.STR_VAR_Name_Colonne_REPERE_DWG2,, "Column_attributs_DWG1", "Column_attributs_DWG2")
+        Me.Repérerer_deux_datagridivew_pour_synchronisation(Me.DataGridView_DWG1, Me.DataGridView_DWG2, Me.STR_VAR_Name_Colonne_REPERE_DWG1, Me.STR_VAR_Name_Colonne_REPERE_DWG2, Nothing, "Column_attributs_DWG1", "Column_attributs_DWG2")
     End Sub
     ''' <summary>
     ''' Keeps only rows holding at least one selected cell. With nothing selected, every row is
@@ -551,7 +557,7 @@ Partial Public Class Form_Comparaison
     End Sub
     Private Sub SupprimerLesLignesNonSélectionnéesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SupprimerLesLignesNonSélectionnéesToolStripMenuItem.Click
         Me.Supprimer_lignes_non_selectione(Me.DataGridView_DWG1)
-        Me.Repérerer_deux_datagridivew_pour_synchronisation(Me.DataGridView_DWG1, Me.DataGridView_DWG2, Me.STR_VAR_Name_Colonne_REPERE_DWG1, Me.STR_VAR_Name_Colonne_REPERE_DWG2,, "Column_attributs_DWG1", "Column_attributs_DWG2")
+        Me.Repérerer_deux_datagridivew_pour_synchronisation(Me.DataGridView_DWG1, Me.DataGridView_DWG2, Me.STR_VAR_Name_Colonne_REPERE_DWG1, Me.STR_VAR_Name_Colonne_REPERE_DWG2, Nothing, "Column_attributs_DWG1", "Column_attributs_DWG2")
     End Sub
 
     Private Sub Button_Ajouter_ligne_Click(sender As Object, e As EventArgs) Handles Button_Ajouter_ligne.Click
@@ -593,7 +599,7 @@ Partial Public Class Form_Comparaison
             If (DWG_TEMP = Nothing) = False Then
                 Me.DataGridView_DWG2.Rows.Clear()
                 Me.Importation_cables(Me.DWG_TEMP, Me.DataGridView_DWG2, Me.CheckedListBox_liste_bloc_DWG2)
-                Repérerer_deux_datagridivew_pour_synchronisation(Me.DataGridView_DWG1, Me.DataGridView_DWG2, Me.STR_VAR_Name_Colonne_REPERE_DWG1, Me.STR_VAR_Name_Colonne_REPERE_DWG2,, "Column_attributs_DWG1", "Column_attributs_DWG2")
+                Repérerer_deux_datagridivew_pour_synchronisation(Me.DataGridView_DWG1, Me.DataGridView_DWG2, Me.STR_VAR_Name_Colonne_REPERE_DWG1, Me.STR_VAR_Name_Colonne_REPERE_DWG2, Nothing, "Column_attributs_DWG1", "Column_attributs_DWG2")
                 bool_annuler_verification = False
 
                 Me.Vérifier_Deux_datagridview(DataGridView_DWG1, DataGridView_DWG2, STR_VAR_Name_Colonne_REPERE_DWG1, STR_VAR_Name_Colonne_REPERE_DWG2, -1, "Column_attributs_DWG1", "Column_attributs_DWG2")
@@ -619,7 +625,7 @@ Partial Public Class Form_Comparaison
 
 
     Private Sub Button_save_plugin_Click(sender As Object, e As EventArgs) Handles Button_save_plugin.Click
-
+        Creer_save()
     End Sub
 
     ''' <summary>

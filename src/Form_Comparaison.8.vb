@@ -109,7 +109,7 @@ Partial Public Class Form_Comparaison
     End Sub
 
 
-    Private Sub ToolStripButton_verifier_Click(sender As Object, e As EventArgs) Handles ToolStripButton_verifier.Click
+    Private Sub ToolStripButton_verifier_Click(sender As Object, e As EventArgs) Handles ToolStripButton_verifier.Click, ContinuerVérificationToolStripMenuItem.Click
         Continuer_verification()
     End Sub
 

@@ -41,10 +41,9 @@ Partial Public Class Form_Comparaison
 
     ''' <summary>
     ''' Dim at class level declares a Private field, visible in every partial file of this class but
-    ''' not outside it. This one starts at 0, which is also a valid first row index, so 0 alone does
-    ''' not show that a check has begun.
+    ''' not outside it. It starts at -1, the value Continuer_verification reads as "no batch".
     ''' </summary>
-    Dim int_row_en_cours_verification As Integer
+    Dim int_row_en_cours_verification As Integer = -1
 
     ''' <summary>
     ''' String fields start as Nothing, not as an empty string. Tests on them must accept Nothing.

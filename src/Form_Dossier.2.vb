@@ -100,7 +100,7 @@ Partial Public Class Form_Dossier
                             Str_TextBox = DRANERO_Texte
                         Else
                             If Str_TextBox <> DRANERO_Texte Then
-                                Str_TextBox = "xxx"
+                                Str_TextBox = "*"
                                 Exit Sub
                             End If
                         End If

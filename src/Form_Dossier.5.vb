@@ -252,7 +252,7 @@ Partial Public Class Form_Dossier
     ''' Closing is cancelled when the save fails, so unsaved edits stay open. Nothing is saved when
     ''' no edit was made or when no drawing is loaded.
     ''' </summary>
-    Private Sub Form_Dossier_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub Form_Dossier_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
 
         ' sauvegarde automatique DWG1
         If bool_modification = True Then
@@ -770,7 +770,7 @@ Partial Public Class Form_Dossier
                     nom_colonne_temp = "REPERE_" & compteurColonne.ToString("D3")
                     If Cls_Outils.Verifier_si_colonne_present_dans_le_datagridview(Form_Plugins_CAD_V2.DataGridView_DWG_BD2, nom_colonne_temp) Then
                         If Form_Plugins_CAD_V2.DataGridView_DWG_BD2.RowCount > compteurLigne Then
-                            Form_Plugins_CAD_V2.DataGridView_DWG_BD2.Item(nom_colonne_temp, compteurLigne).Value = Me.TextBox_Nom_du_folio.Text
+                            Form_Plugins_CAD_V2.DataGridView_DWG_BD2.Item(nom_colonne_temp, compteurLigne).Value = Me.TextBox_REPERE_FOLIO.Text
                         End If
                     End If
 

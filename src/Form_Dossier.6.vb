@@ -123,6 +123,7 @@ Partial Public Class Form_Dossier
 
 
         ' Lecture des cartouches et mise à jour des variables
+        CheckedListBox_Cartouches.SelectedIndex = -1
 
         For i As Integer = 0 To (CheckedListBox_Cartouches.Items.Count - 1)
             ' The sheet number is read from TextBox_REPERE_FOLIO, so the item must be checked and
@@ -148,6 +149,7 @@ Partial Public Class Form_Dossier
                 decallage = 0 'Si c'est le dernier élément, on prend donc le folio1 pour modèle
             End If
             TextBox_FOLIO_SUIVANT.Text = lst_num_folio(decallage)
+            Écriture_valeurs(Str_Folio_suivant_nombre, TextBox_FOLIO_SUIVANT.Text)
             ' Pending messages run while this block is still the only one checked, before it is
             ' unchecked again.
             Application.DoEvents()
@@ -209,8 +211,8 @@ Partial Public Class Form_Dossier
 
     End Sub
 
-    Private Sub Form_Dossier_Load(sender As Object, e As EventArgs)
-        traduction_Form_Dossier(Me)
+    Private Sub Form_Dossier_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Traduction_Form.traduction_Form_Dossier(Me)
         'pour les infos textbox
 
         Form_Plugins_CAD_V2.RichTextBox_Externe = RichTextBox_Info_Commande_2

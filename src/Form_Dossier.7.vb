@@ -490,7 +490,7 @@ Partial Public Class Form_Dossier
 
     End Sub
 
-    Private Sub Form_Dossier_Closing(sender As Object, e As CancelEventArgs)
+    Private Sub Form_Dossier_Closing(sender As Object, e As CancelEventArgs) Handles MyBase.Closing
         ' On s'assure que les contrôles liés aux propriétés
         ' ont le temps de copier leurs valeurs dans les propriétés.
         ' Remarque : le code suivant n'inverse pas la vérification des données,

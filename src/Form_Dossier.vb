@@ -244,7 +244,7 @@ Partial Public Class Form_Dossier
     ''' One String holds the whole list. How entries are separated is decided by the code that fills
     ''' and splits it, not by this declaration.
     ''' </summary>
-    Public Str_Liste_Bloc_DWG_PDG_et_Folio As String
+    Public Str_Liste_Bloc_DWG_PDG_et_Folio As String = ""
     ''' <summary>
     ''' This field is an Integer, whereas NumericUpDown.Value is a Decimal. Moving a value between
     ''' them needs a conversion, and any fractional part is lost. It starts at 0.
