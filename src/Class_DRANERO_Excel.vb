@@ -1,4 +1,3 @@
-Imports System.IO
 Imports ClosedXML.Excel
 
 ''' <summary>
@@ -47,7 +46,6 @@ Public Class Class_DRANERO_Excel
                 Next
             Next
 
-            ws.SheetView.FreezeRows(1)
             wb.SaveAs(Str_fichier)
         End Using
 

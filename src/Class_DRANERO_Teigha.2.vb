@@ -155,6 +155,7 @@ Partial Public Class Class_DRANERO_Teigha
                 acAbsViewportDataAc.Dispose()
                 vportObj.Dispose()
             End Using
+            Transaction.Commit()
         End Using
 
     End Sub

@@ -436,6 +436,7 @@ Partial Public Class Class_DRANERO_Teigha
                     End If
                 Next
             End Using
+            tx.Commit()
         End Using
     End Sub
 
@@ -563,6 +564,7 @@ ByVal database As Database) As ObjectId
                 End Using
 
             End Using
+            tx.Commit()
         End Using
     End Sub
 

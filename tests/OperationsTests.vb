@@ -512,6 +512,63 @@ Public Class OperationsTests
     End Sub
 
     <Fact>
+    Public Sub Whole_drawing_cleaning_routines()
+        Dim db = Ouvrir(Creer_dessin("plan"))
+        Using T As New Class_DRANERO_Teigha
+            T.Supprimer_Masques_Wipeout_ModelEtBlocs(db)
+            T.Supprimer_3D_ModelEtBlocs(db)
+            T.SupprimerTousLesPoints_DansObjetEtBlocs(db)
+            T.Bloc_forcer_TOUS_LES_BLOCS_couleur_ByBlock(db)
+        End Using
+        Dim ms = Types(db, BlockTableRecord.ModelSpace)
+        Assert.DoesNotContain("Wipeout", ms) : Assert.DoesNotContain("Face", ms)
+        ' Les points de l'espace objet restent : seuls ceux des blocs sont supprimés.
+        Assert.Contains("DBPoint", ms)
+        Assert.Equal({"Line", "Solid", "Hatch", "AttributeDefinition"}, Types(db, "BLOC_A"))
+        Assert.All(Contenu(db, "BLOC_A"), Sub(e) Assert.Equal(0, Couleur(e)))
+    End Sub
+
+    <Fact>
+    Public Sub Block_inserted_in_zone_gets_attributes_then_model_space_cleared()
+        Dim db = Ouvrir(Creer_dessin("plan"))
+        Using T As New Class_DRANERO_Teigha
+            ' BLOC_B (4 x 4) dans une zone de 40 x 40 : échelle 10, et position en miroir du centre par le point d'insertion.
+            T.Insertion_Bloc_Model_Space(db, "BLOC_B", 200, 200, P(100, 100), P(140, 140))
+            Dim br = Inserts(db).Last()
+            Assert.Equal(10.0, br.ScaleFactors.X, 6)
+            Assert.Equal(P(180, 180), br.Position)
+            T.Insertion_Bloc_Model_Space(db, "BLOC_A", 5, 5)
+            Dim nouveau = Inserts(db).Last()
+            T.Actualisation_attribut(nouveau.ObjectId)
+            Assert.Equal({"REF"}, Attributs(db, nouveau).Keys.ToArray())
+            T.Insertion_Bloc_Model_Space(db, "ABSENT", 0, 0)
+            Assert.Equal(10, Inserts(db).Count)
+            T.Effacer_all_espace_object_DB(db)
+            Assert.Empty(Contenu(db, BlockTableRecord.ModelSpace))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Layer_creation_and_cabling_polyline()
+        Dim db = Ouvrir(Creer_dessin("plan"))
+        Using T As New Class_DRANERO_Teigha
+            T.Creer_layer(db, "NOUVEAU", 3)
+            Quand_dialogue(Sub(d) d.DialogResult = DialogResult.OK)
+            T.Creer_layer(db, "MAUVAIS|NOM", 1)
+            T.CreerPolyligneCablage(db, P(0, 0), P(10, 5), "CALQUE_A")
+        End Using
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim lt As LayerTable = tr.GetObject(db.LayerTableId, OpenMode.ForRead)
+            Assert.Equal(3, CType(tr.GetObject(lt("NOUVEAU"), OpenMode.ForRead), LayerTableRecord).Color.ColorIndex)
+            Assert.False(lt.Has("MAUVAIS|NOM"))
+            Assert.True(lt.Has("CALQUE_A_CABLAGE"))
+        End Using
+        Dim pl = Contenu(db, BlockTableRecord.ModelSpace).OfType(Of Polyline).Single()
+        Assert.Equal("CALQUE_A_CABLAGE", pl.Layer)
+        Assert.Equal({0.0, 0, 10, 0, 10, 5}, Enumerable.Range(0, 3).SelectMany(Function(i) {pl.GetPoint2dAt(i).X, pl.GetPoint2dAt(i).Y}).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub Colour_names_and_indexes_convert_both_ways()
         Using T As New Class_DRANERO_Teigha
             Assert.Equal({"5", "5", "256", "0", "xyz"}, {T.Color_Index("bleu"), T.Color_Index("BLUE"), T.Color_Index("DuCalque"), T.Color_Index("BYBLOCK"), T.Color_Index("xyz")})

@@ -597,12 +597,13 @@ Namespace Teigha.DatabaseServices
             Return TryCast(Find(d.GetAt(name).H), Layout)
         End Function
 
-        ''' <summary>Finds an object by handle (Nothing-safe variant of GetObjectId).</summary>
+        ''' <summary>Finds an object by handle (src reaches it by reflection).</summary>
         Public Function TryGetObjectId(h As Handle, ByRef id As ObjectId) As Boolean
             If Objs.ContainsKey(h.Value) Then id = IdOf(h.Value) : Return True
             id = ObjectId.Null
             Return False
         End Function
+
         Public Function GetObjectId(createIfNotFound As Boolean, objHandle As Handle, xRefId As Integer) As ObjectId
             Dim r As ObjectId
             Return If(TryGetObjectId(objHandle, r), r, ObjectId.Null)
@@ -869,6 +870,8 @@ Namespace Teigha.DatabaseServices
             Map.Map(lay.ObjectId) = target.ObjectId
             target.CopyFrom(lay)
             If srcBtr Is Nothing Then Return
+            ' the Layout object itself cloned into a dictionary: an existing layout keeps its record
+            If dict IsNot Nothing AndAlso existing IsNot Nothing AndAlso TypeOf Dst.Find(existing.BtrH) Is BlockTableRecord AndAlso Not Dst.Find(existing.BtrH).Erased Then Return
             If Map.Contains(srcBtr.ObjectId) AndAlso Dst.Find(Map.Map(srcBtr.ObjectId).H) IsNot Nothing Then
                 target.BlockTableRecordId = Map.Map(srcBtr.ObjectId) : Return
             End If

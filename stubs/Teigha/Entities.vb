@@ -959,7 +959,7 @@ Namespace Teigha.DatabaseServices
         Friend W As Double = 100
         Friend Ht As Double = 100
         Friend VCenter As Point2d
-        Friend VHeight As Double = 100
+        Friend VHeight As Double      ' 0: the paper height (scale 1)
         Friend Lck As Boolean
         Public Sub New()
         End Sub
@@ -1010,7 +1010,7 @@ Namespace Teigha.DatabaseServices
         End Property
         Public Property ViewHeight As Double
             Get
-                Return VHeight
+                Return If(VHeight = 0, Ht, VHeight)
             End Get
             Set(value As Double)
                 Touch() : VHeight = value
@@ -1019,7 +1019,7 @@ Namespace Teigha.DatabaseServices
         ''' <summary>Paper units per model unit (Height / ViewHeight).</summary>
         Public Property CustomScale As Double
             Get
-                Return If(VHeight = 0, 0, Ht / VHeight)
+                Return If(ViewHeight = 0, 1, Ht / ViewHeight)
             End Get
             Set(value As Double)
                 If value <= 0 Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput, "eInvalidInput: scale")

@@ -51,7 +51,7 @@ Namespace Teigha.GraphicsSystem
         End Sub
     End Class
 
-    ''' <summary>Viewport protocol extension: SetView writes the view's zoomed extents into a Viewport entity.</summary>
+    ''' <summary>Viewport protocol extension: SetView writes the view's zoomed extents into the viewport (entity or active table record).</summary>
     Public Class AbstractViewportData
         Inherits Teigha.Runtime.DisposableWrapper
         Private ReadOnly _vp As DBObject
@@ -60,11 +60,19 @@ Namespace Teigha.GraphicsSystem
         End Sub
         Public Sub SetView(view As Teigha.Runtime.RXObject)
             Dim v = TryCast(view, View)
-            Dim vp = TryCast(_vp, Viewport)
-            If v Is Nothing OrElse vp Is Nothing OrElse v.ZoomedExtents Is Nothing Then Return
+            If v Is Nothing OrElse v.ZoomedExtents Is Nothing Then Return
             Dim a = v.ZoomedExtents.GetMinimumPoint(), b = v.ZoomedExtents.GetMaximumPoint()
-            vp.ViewCenter = New Point2d((a.X + b.X) / 2, (a.Y + b.Y) / 2)
-            If b.Y > a.Y Then vp.ViewHeight = b.Y - a.Y
+            Dim c As New Point2d((a.X + b.X) / 2, (a.Y + b.Y) / 2)
+            Dim vp = TryCast(_vp, Viewport)
+            If vp IsNot Nothing Then
+                vp.ViewCenter = c
+                If b.Y > a.Y Then vp.ViewHeight = b.Y - a.Y
+            End If
+            Dim vr = TryCast(_vp, ViewportTableRecord)
+            If vr IsNot Nothing Then
+                vr.UpgradeOpen()
+                vr.Center = c : vr.VHeight = b.Y - a.Y
+            End If
         End Sub
     End Class
 

@@ -305,8 +305,8 @@ Namespace Teigha.DatabaseServices
         Friend Shared Function Write(db As Database, precision As Integer) As List(Of String)
             _prec = precision
             Dim r As New List(Of String)
-            G(r, 0, "SECTION") : G(r, 2, "HEADER") : G(r, 9, "$ACADVER") : G(r, 1, "AC1009") : G(r, 0, "ENDSEC")
-            G(r, 0, "SECTION") : G(r, 2, "TABLES") : G(r, 0, "TABLE") : G(r, 2, "LAYER")
+            G(r, 0, "SECTION") : G(r, 2, "HEADER") : G(r, 9, "$ACADVER") : G(r, 1, "AC1009") : G(r, 9, "$HANDLING") : G(r, 70, "1") : G(r, 0, "ENDSEC")
+            G(r, 0, "SECTION") : G(r, 2, "TABLES") : G(r, 0, "TABLE") : G(r, 2, "LAYER") : G(r, 70, db.Layers().Recs.Count.ToString())
             For Each id In db.Layers().Recs
                 Dim l = TryCast(db.Find(id.H), LayerTableRecord)
                 If l Is Nothing OrElse l.Erased Then Continue For
