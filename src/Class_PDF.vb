@@ -1,6 +1,7 @@
 Imports PdfSharp.Pdf
 Imports PdfSharp.Drawing
 Imports Teigha.DatabaseServices
+Imports Teigha.GraphicsSystem
 
 ''' <summary>
 ''' Impression PDF des présentations d'un DWG (PDFsharp).
@@ -35,16 +36,24 @@ Public Class Class_PDF
         Dim Str_chemin_pdf As String = System.IO.Path.ChangeExtension(db.Filename, ".pdf")
 
         Using Document_pdf As New PdfDocument()
-            For Each Nom_presentation In Liste_presentations
-                Dim Page = Document_pdf.AddPage()
-                ' A3 paysage
-                Page.Width = XUnit.FromMillimeter(420)
-                Page.Height = XUnit.FromMillimeter(297)
-                Using Graphique As XGraphics = XGraphics.FromPdfPage(Page)
-                    Dessiner_presentation(db, Nom_presentation, Graphique, Page.Width.Point, Page.Height.Point)
-                End Using
-                Form_Plugins_CAD_V2.Maj_texte_information_logiciel(Lang.R("Impression : ") & Nom_presentation, Form_Plugins_CAD_V2.Type_Couleur_texte.Noir)
-            Next
+            Using Transaction_pdf As Transaction = db.TransactionManager.StartTransaction()
+                Dim Dictionnaire_presentations As DBDictionary = Transaction_pdf.GetObject(db.LayoutDictionaryId, OpenMode.ForRead)
+                For Each Nom_presentation In Liste_presentations
+                    If Not Dictionnaire_presentations.Contains(Nom_presentation) Then Continue For
+                    Dim Presentation As Layout = Transaction_pdf.GetObject(Dictionnaire_presentations.GetAt(Nom_presentation), OpenMode.ForRead)
+                    ' vue = tout le contenu de la présentation ; page A3 dans le sens de ce contenu
+                    Dim Vue As Extents3d? = PlainRenderer.Extents(Presentation.BlockTableRecordId)
+                    Dim Bool_portrait As Boolean = Vue.HasValue AndAlso (Vue.Value.MaxPoint.Y - Vue.Value.MinPoint.Y) > (Vue.Value.MaxPoint.X - Vue.Value.MinPoint.X)
+                    Dim Page = Document_pdf.AddPage()
+                    Page.Width = XUnit.FromMillimeter(If(Bool_portrait, 297, 420))
+                    Page.Height = XUnit.FromMillimeter(If(Bool_portrait, 420, 297))
+                    Using Graphique As XGraphics = XGraphics.FromPdfPage(Page)
+                        Dessiner_presentation(Presentation.BlockTableRecordId, Vue, Graphique, Page.Width.Point, Page.Height.Point)
+                    End Using
+                    Form_Plugins_CAD_V2.Maj_texte_information_logiciel(Lang.R("Impression : ") & Nom_presentation, Form_Plugins_CAD_V2.Type_Couleur_texte.Noir)
+                Next
+                Transaction_pdf.Commit()
+            End Using
             Document_pdf.Save(Str_chemin_pdf)
         End Using
 
@@ -54,11 +63,26 @@ Public Class Class_PDF
     End Function
 
     ''' <summary>
-    ''' Dessine la présentation sur la page, par le rendu simple du remplaçant Teigha (stubs/Teigha/GraphicsSystem.vb).
-    ''' Tant que ce rendu n'existe pas, la page reste blanche.
+    ''' Dessine l'espace de la présentation sur la page par le rendu simple du remplaçant Teigha (PlainRenderer) : une
+    ''' image de la page (100 points par pouce, fond blanc) posée sur toute la page. Une présentation vide reste blanche.
     ''' </summary>
-    Private Sub Dessiner_presentation(db As Database, Nom_presentation As String, Graphique As XGraphics, Largeur As Double, Hauteur As Double)
-        ' TODO rendu : image de la présentation par le rendu simple du remplaçant, puis Graphique.DrawImage(image, 0, 0, Largeur, Hauteur)
+    Private Sub Dessiner_presentation(Id_espace As ObjectId, Vue As Extents3d?, Graphique As XGraphics, Largeur As Double, Hauteur As Double)
+        If Not Vue.HasValue Then Exit Sub
+        Dim Largeur_px As Integer = CInt(Largeur / 72 * 100)
+        Dim Hauteur_px As Integer = CInt(Hauteur / 72 * 100)
+        Using Image_page As New System.Drawing.Bitmap(Largeur_px, Hauteur_px)
+            Using g = System.Drawing.Graphics.FromImage(Image_page)
+                g.Clear(System.Drawing.Color.White)
+                PlainRenderer.Draw(g, Id_espace, Vue.Value, New System.Drawing.Rectangle(0, 0, Largeur_px, Hauteur_px))
+            End Using
+            Using Flux As New System.IO.MemoryStream()
+                Image_page.Save(Flux, System.Drawing.Imaging.ImageFormat.Png)
+                Flux.Position = 0
+                Using Image_pdf = XImage.FromStream(Flux)
+                    Graphique.DrawImage(Image_pdf, 0, 0, Largeur, Hauteur)
+                End Using
+            End Using
+        End Using
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

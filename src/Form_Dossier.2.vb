@@ -73,7 +73,7 @@ Partial Public Class Form_Dossier
 
     ''' <summary>
     ''' Same comparison as Lecture_des_valeurs, but over every row of DataGridView_DWG_BD2 with no
-    ''' drawing selection. The mismatch marker here is "xxx", not "*".
+    ''' drawing selection. The mismatch marker is "*" too, which Écriture_valeurs skips.
     ''' </summary>
     Private Sub Lecture_des_valeurs_pour_importation(ByVal Str_Nom_colonne As String, ByRef Str_TextBox As String)
         Str_TextBox = Nothing

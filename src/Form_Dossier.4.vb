@@ -73,8 +73,6 @@ Partial Public Class Form_Dossier
         TextBox_ID_INDICE.Text = Nothing
 
 
-        ' Once the fields are cleared, the form counts as unmodified.
-        Bool_modification = False
         bool_en_cours_import = False
     End Sub
 

@@ -48,7 +48,7 @@ Public Class FormDossierTests
 
 #Region "Dessin et paramétres de test"
 
-    Private Shared Sub Ecrire_parametres(dossier As String, pourcent As Integer)
+    Private Shared Sub Ecrire_parametres(dossier As String, pourcent As Integer, ParamArray lignes_en_plus As String())
         Dim l As New List(Of String) From {"DOSSIER-PARAMETRE-V0.1", "PERCENT=" & pourcent, "LISTE_BLOC=CARTOUCHE",
             "Str_NOM_SOCIETE=SOCIETE", "Str_ADRESSE=ADRESSE", "Str_N_PLAN=N_PLAN", "Str_DESIGNATION_PLAN_1=DESIGNATION_1",
             "Str_Nom_du_folio=NOM_FOLIO", "Str_Repere_folio=REPERE", "Str_Nombre_folio=NB_FOLIO",
@@ -59,6 +59,7 @@ Public Class FormDossierTests
                 l.Add(vars(k) & lettre & "=" & Tags_indice(k) & "_" & lettre)
             Next
         Next
+        l.AddRange(lignes_en_plus)
         File.WriteAllLines(Path.Combine(dossier, "PARAMETRE-DOSSIER.INIPLS"), l, Encoding.UTF8)
     End Sub
 
@@ -179,9 +180,10 @@ Public Class FormDossierTests
     Private Shared Sub Ouvrir_dossier(action As Action(Of Form_Dossier))
         Dim erreur As Exception = Nothing
         Dim fait As Boolean = False
-        Using t As New Timer With {.Interval = 50}
+        Using t As New Timer With {.Interval = 50}, t_messages As New Timer With {.Interval = 100}
+            AddHandler t_messages.Tick, Sub() Fermer_messages()
+            t_messages.Start()
             AddHandler t.Tick, Sub()
-                                   Fermer_messages()
                                    If fait Then Return
                                    Dim f = Application.OpenForms.OfType(Of Form_Dossier).FirstOrDefault()
                                    If f Is Nothing OrElse Not f.Visible Then Return
@@ -363,6 +365,8 @@ Public Class FormDossierTests
         Dim pdf = Path.ChangeExtension(Fichier_DWG, ".pdf")
         Using d = PdfSharp.Pdf.IO.PdfReader.Open(pdf, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
             Assert.Equal(2, d.PageCount)
+            ' chaque page porte l'image de sa présentation (rendu simple du remplaçant)
+            Assert.All(d.Pages.Cast(Of PdfSharp.Pdf.PdfPage), Sub(p) Assert.True(p.Resources.Elements.ContainsKey("/XObject")))
         End Using
         Assert.True(journal.IndexOf("Impression : Plan R+1") < journal.IndexOf("Impression : Plan RDC"))
     End Sub
@@ -474,9 +478,14 @@ Public Class FormDossierTests
 
     <Fact>
     Public Sub J11_save_on_close_after_an_edit()
+        ' indices D à L rattachés à un attribut présent : aucune cellule grise ne reçoit de lettre au rafraîchissement
+        Ecrire_parametres(Dossier, 90, "DEFGHIJKL".Select(Function(c) "Str_IND_" & c & "=IND_C").ToArray())
         Ouvrir_dossier(Sub(f)
                            f.TextBox_Nom_societe.Text = "SAUVEE"
                            Valider(f.TextBox_Nom_societe)
+                           ' cliquer un folio (le focus va à la liste) rafraîchit la fenêtre : la modification reste à sauvegarder
+                           f.ActiveControl = f.CheckedListBox_Cartouches
+                           Cocher_seul(f, 0)
                        End Sub)
         Assert.Equal("SAUVEE", Relire_fichier()("P5")("SOCIETE"))
     End Sub
