@@ -536,7 +536,7 @@ Partial Public Class Form_25904
     ''' Ouvre le fichier avec l'application associée. Sous Mono (Linux), l'ouverture "shell" d'un
     ''' document échoue toujours : elle passe alors par xdg-open.
     ''' </summary>
-    Private Sub Ouvrir_avec_application_associee(Str_fichier As String)
+    Friend Shared Sub Ouvrir_avec_application_associee(Str_fichier As String)
         If Environment.OSVersion.Platform = PlatformID.Unix Then
             Process.Start("xdg-open", """" & Str_fichier & """")
         Else

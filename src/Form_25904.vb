@@ -115,7 +115,7 @@ Partial Public Class Form_25904
     End Sub
 
     Private Sub Form_25904_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-
+        Traduction_Form.traduction_Form_25904(Me)
         Bool_en_cours_d_importation = True
         ' Assigned before any logging below.
         Form_Plugins_CAD_V2.RichTextBox_Externe = RichTextBox_Info_Commande_2

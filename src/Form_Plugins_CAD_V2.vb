@@ -258,7 +258,7 @@ Public Class Form_Plugins_CAD_V2
             Maj_texte_information_logiciel(Lang.R("Dossier fonction introuvable merci de définir votre dossier fonction"), Type_Couleur_texte.Rouge)
             Exit Sub
         End If
-        Process.Start(Str_mon_dossier_plugins)
+        Form_25904.Ouvrir_avec_application_associee(Str_mon_dossier_plugins)
     End Sub
 
     '###############################################################################################
@@ -330,7 +330,10 @@ Public Class Form_Plugins_CAD_V2
             Methode_Executer.Invoke(Plugin, Nothing)
         Catch ex As Reflection.TargetInvocationException
             Maj_texte_information_logiciel(Str_cle & " : " & ex.InnerException.Message, Type_Couleur_texte.Rouge)
+            Exit Sub
         End Try
+        ' Le DWG est ensuite sauvegardé selon le mode choisi (automatique, ou manuel : l'utilisateur confirme).
+        If DWG1 IsNot Nothing Then Save_DWG(DWG1, True)
     End Sub
 
 End Class

@@ -171,11 +171,16 @@ Public Class MainWindowTests
         Cliquer(g, f.Column_Plugins_Nom_plugin.Index, pdf.Index, "OnCellDoubleClick")
         Assert.Contains("Ce plugin ne contient pas de méthode Executer", f.RichTextBox_info_commande.Text)
 
-        ' Une commande jointe de bout en bout : "Supprimer tous les points" sur DWG1.
-        f.Ouvrir_fichier_DWG(Creer_dessin("points.dwg"))
+        ' Une commande jointe de bout en bout : "Supprimer tous les points" sur DWG1, puis sauvegardé (mode automatique).
+        Dim chemin = Creer_dessin("points.dwg")
+        f.Ouvrir_fichier_DWG(chemin)
         Dim points = g.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(f.Column_Plugins_Adresse.Index).Value) = "DRANERO.Tools.DeleteAllPoints")
         Cliquer(g, f.Column_Plugins_Nom_plugin.Index, points.Index, "OnCellDoubleClick")
         Assert.Equal({"Circle"}, Entites(f.DWG1))
+        Using relu As New Database(False, True)
+            relu.ReadDwgFile(chemin, FileOpenMode.OpenForReadAndAllShare, False, "")
+            Assert.Equal({"Circle"}, Entites(relu))
+        End Using
     End Sub
 
     <Fact>
