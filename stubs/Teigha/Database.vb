@@ -113,11 +113,6 @@ Namespace Teigha.DatabaseServices
                 Return Db Is Nothing OrElse H = 0
             End Get
         End Property
-        Public ReadOnly Property IsValid As Boolean
-            Get
-                Return Not IsNull AndAlso Db.Objs.ContainsKey(H)
-            End Get
-        End Property
         Public ReadOnly Property IsErased As Boolean
             Get
                 If IsNull Then Return False
@@ -265,12 +260,6 @@ Namespace Teigha.DatabaseServices
         Public Sub New(ParamArray values() As TypedValue)
             If values IsNot Nothing Then L.AddRange(values)
         End Sub
-        Public Sub Add(value As TypedValue)
-            L.Add(value)
-        End Sub
-        Public Function AsArray() As TypedValue()
-            Return L.ToArray()
-        End Function
         Public Function GetEnumerator() As ResultBufferEnumerator
             Return New ResultBufferEnumerator(L)
         End Function
@@ -334,21 +323,6 @@ Namespace Teigha.DatabaseServices
             _db.Txs.Add(t)
             Return t
         End Function
-        Public ReadOnly Property TopTransaction As Transaction
-            Get
-                Return If(_db.Txs.Count = 0, Nothing, _db.Txs(_db.Txs.Count - 1))
-            End Get
-        End Property
-        Public ReadOnly Property NumberOfActiveTransactions As Integer
-            Get
-                Return _db.Txs.Count
-            End Get
-        End Property
-        Public Function GetObject(id As ObjectId, mode As OpenMode) As DBObject
-            Return id.GetObject(mode)
-        End Function
-        Public Sub AddNewlyCreatedDBObject(obj As DBObject, add As Boolean)
-        End Sub
     End Class
 
     ''' <summary>
@@ -647,9 +621,15 @@ Namespace Teigha.DatabaseServices
         Public Sub SaveAs(fileName As String, version As DwgVersion)
             Dim full = Path.GetFullPath(fileName)
             If Path.GetExtension(full) = "" Then full &= ".dwg"
-            WriteTo(full)
-            _fileName = full
+            Dim before = _version
             _version = version
+            Try
+                WriteTo(full)
+            Catch
+                _version = before
+                Throw
+            End Try
+            _fileName = full
         End Sub
         Private Sub WriteTo(full As String)
             Try

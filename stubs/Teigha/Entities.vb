@@ -73,14 +73,6 @@ Namespace Teigha.DatabaseServices
                 Touch() : Lay = value
             End Set
         End Property
-        Public Property LayerId As ObjectId
-            Get
-                Return If(Db Is Nothing, ObjectId.Null, Db.Layers().Item(Lay))
-            End Get
-            Set(value As ObjectId)
-                Layer = DirectCast(value.Db.Find(value.H), LayerTableRecord).Name
-            End Set
-        End Property
         Public Property Color As Color
             Get
                 Return Col

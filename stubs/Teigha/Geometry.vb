@@ -180,9 +180,6 @@ Namespace Teigha.Geometry
             Dim m As New Matrix3d(r)
             Return Displacement(center - Point3d.Origin) * m * Displacement(Point3d.Origin - center)
         End Function
-        Public Shared Function Mirroring(p As Point3d) As Matrix3d
-            Return Scaling(-1, p)
-        End Function
         Friend Shared Function FromInsert(pos As Point3d, sc As Scale3d, rot As Double) As Matrix3d
             Dim c = Math.Cos(rot), s = Math.Sin(rot)
             Return New Matrix3d(New Double() {c * sc.X, -s * sc.Y, 0, pos.X, s * sc.X, c * sc.Y, 0, pos.Y, 0, 0, sc.Z, pos.Z})

@@ -37,11 +37,6 @@ Namespace Teigha.DatabaseServices
                 Return Erased
             End Get
         End Property
-        Public ReadOnly Property IsWriteEnabled As Boolean
-            Get
-                Return True
-            End Get
-        End Property
         ''' <summary>XData: a copy (Nothing when there is none); setting replaces the groups of the same application (1001).</summary>
         Public Property XData As ResultBuffer
             Get
@@ -74,8 +69,6 @@ Namespace Teigha.DatabaseServices
 
         Public Sub UpgradeOpen()
             Touch()
-        End Sub
-        Public Sub DowngradeOpen()
         End Sub
         Public Sub [Erase]()
             [Erase](True)
@@ -589,14 +582,6 @@ Namespace Teigha.DatabaseServices
         End Sub
         Friend Sub New()
         End Sub
-        Public Property PlotSettingsName As String
-            Get
-                Return PsName
-            End Get
-            Set(value As String)
-                Touch() : PsName = value
-            End Set
-        End Property
         Public Sub CopyFrom(other As DBObject)
             If Not TypeOf other Is PlotSettings Then Throw New Teigha.Runtime.Exception(ErrorStatus.InvalidInput)
             Touch()
@@ -679,9 +664,6 @@ Namespace Teigha.DatabaseServices
                 Return If(pts.Count = 0, New Extents3d(), Extents3d.Of(pts))
             End Get
         End Property
-        Public Overrides Sub [Erase](eraseIt As Boolean)
-            MyBase.Erase(eraseIt)
-        End Sub
         Friend Overrides Sub Remap(ctx As CloneContext)
             BtrH = 0
         End Sub
@@ -717,11 +699,6 @@ Namespace Teigha.DatabaseServices
                 Dim l = Get1(value)
                 Db().CurLayout = l.LayoutName
             End Set
-        End Property
-        Public ReadOnly Property LayoutCount As Integer
-            Get
-                Return Db().LayoutDict().Count
-            End Get
         End Property
         Public Function LayoutExists(name As String) As Boolean
             Return Db().FindLayout(name) IsNot Nothing
@@ -803,9 +780,6 @@ Namespace Teigha.DatabaseServices
             Order.RemoveAll(Function(x) ids.Contains(x))
             Order.InsertRange(0, ids.L)
         End Sub
-        Public Function GetFullDrawOrder(honorSortentsMask As Byte) As ObjectIdCollection
-            Return New ObjectIdCollection(Order)
-        End Function
     End Class
 
     Public Class DBObjectCollection
