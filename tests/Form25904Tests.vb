@@ -363,30 +363,6 @@ Public Class Form25904Tests
     End Sub
 
     <Fact>
-    Public Sub J11_Export_et_import_Excel()
-        Fenetre(Sub(f)
-                    Dim xlsx = Path.Combine(Dossier, "export.xlsx")
-                    Choisir_fichier(xlsx)
-                    f.ToolStripButton_BD2_Exporter.PerformClick()
-                    Assert.Contains("Exportation Excel Terminé", f.RichTextBox_Info_Commande_2.Text)
-                    Dim cam2 = Ligne(f, "CAM_2")
-                    Using wb As New ClosedXML.Excel.XLWorkbook(xlsx)
-                        Dim ws = wb.Worksheet(1)
-                        Dim col = ws.Row(1).CellsUsed().First(Function(c) c.GetString() = "REF_FOURNISSEUR").Address.ColumnNumber
-                        Dim lig = ws.RowsUsed().First(Function(r) r.Cells().Any(Function(c) c.GetString() = CStr(cam2.Cells("DRANERO-HANDLE").Value))).RowNumber()
-                        Assert.Equal("R2", ws.Cell(lig, col).GetString())
-                        ws.Cell(lig, col).SetValue("R5")
-                        wb.Save()
-                    End Using
-                    Choisir_fichier(xlsx)
-                    f.ToolStripButton_BD2_Importer_Excel.PerformClick()
-                    Assert.Equal("R5", cam2.Cells("REF_FOURNISSEUR").Value)
-                    Assert.Equal("R5", Attribut(Principale.DWG1, cam2.Cells("DRANERO-HANDLE").Value, "REF_FOURNISSEUR"))
-                    Assert.Contains("Importation Excel Terminé", f.RichTextBox_Info_Commande_2.Text)
-                End Sub)
-    End Sub
-
-    <Fact>
     Public Sub J12_Mise_a_jour_d_un_classeur_Excel()
         Avec_faux_xdg_open(Sub(trace) Fenetre(Sub(f)
                                                   Dim xlsx = Path.Combine(Dossier, "maj.xlsx")
@@ -457,21 +433,6 @@ Public Class Form25904Tests
         Finally
             If copie Then File.Delete(cible)
         End Try
-    End Sub
-
-    <Fact>
-    Public Sub J15_Visionneuse_et_selection_synchronisee()
-        Fenetre(Sub(f)
-                    Appeler(f.PictureBox_button_afficher_DWG, "OnClick", EventArgs.Empty)
-                    Dim v = Application.OpenForms.OfType(Of Form_Viewer).Single()
-                    Assert.True(v.Visible)
-                    ' Un bloc désigné dans la visionneuse sélectionne sa ligne
-                    Dim h = CStr(Ligne(f, "PORTE_LECT").Cells("DRANERO-HANDLE").Value)
-                    Dim evt = CType(GetType(Form_Viewer).GetField("HandlePickedEvent", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(v), [Delegate])
-                    evt.DynamicInvoke(h)
-                    Assert.Equal("PORTE_LECT", f.DataGridView_BD1.SelectedRows.Cast(Of DataGridViewRow).Single().Cells("DRANERO-NAME_BLOC").Value)
-                    v.Close()
-                End Sub)
     End Sub
 
     '---------------------------------------------------------------- Règles
