@@ -490,6 +490,8 @@ Public Class OperationsTests
     Public Sub Batch_over_main_window_list_imports_and_saves_each_drawing()
         Dim chemins = {Creer_dessin("plan1"), Creer_dessin("plan2")}
         Dim liste = F().DataGridView_Liste_DWG_a_traiter
+        ' L'instance par défaut de la fenêtre principale est propre au fil d'exécution : on part de grilles vides.
+        liste.Rows.Clear() : F().DataGridView_DWG_BD1.Columns.Clear()
         For Each c In chemins : liste(F().Column_DWG_1.Index, liste.Rows.Add()).Value = c : Next
         Using T As New Class_DRANERO_Teigha
             T.BD_DATAGRIDVIEW_EXPORT_excel_All_DWG("BLOC_A")
