@@ -41,28 +41,7 @@ Public Class ExcelTests
 
     ' Le dessin de test ouvert comme DWG1, puis la fenêtre Form_25904 ouverte comme par la commande
     Private Sub Fenetre(action As Action(Of Form_25904))
-        Dim chemin = Dessin("test.dwg")
-        Principale.Str_mon_dossier_plugins = Dossier
-        File.WriteAllLines(Path.Combine(Dossier, "ZENTALOR-DOSSIER.INIPLS"), {"ZENTALOR-PARAMETRE-V0.1", "LISTE_BLOCS=CAM*"})
-        Using t As New Class_DRANERO_Teigha
-            Assert.True(t.Open_DWG(Principale.DWG1, chemin, Principale.lm1))
-        End Using
-        Dim erreur As Exception = Nothing
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim f = Application.OpenForms.OfType(Of Form_25904).FirstOrDefault(Function(x) x.Visible)
-                                If f Is Nothing Then Exit Sub
-                                tm.Stop() : tm.Dispose()
-                                Try
-                                    action(f)
-                                Catch ex As Exception
-                                    erreur = ex
-                                End Try
-                                f.Close()
-                            End Sub
-        tm.Start()
-        Call New Class_Plugins_FORM.FORM_PLUGINS_ZENTALOR().Executer()
-        If erreur IsNot Nothing Then Throw New Exception(erreur.ToString)
+        Ouvrir_Form_25904(Dossier, Dessin("test.dwg"), "CAM*", action)
     End Sub
 
     ' Répond dans l'ordre aux prochaines fenêtres modales ouvertes au-dessus de Form_25904 (boîtes de fichier ou de message)

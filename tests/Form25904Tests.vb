@@ -61,26 +61,9 @@ Public Class Form25904Tests
         Return chemin
     End Function
 
-    ' Ouvre le dessin comme DWG1, écrit la liste des blocs dans le dossier fonction, lance la commande
-    ' DRANERO.DEV.ZENTALOR et exécute action dans la fenêtre ouverte, qui est ensuite fermée.
+    ' Form_25904 ouverte comme par la commande sur le dessin de test (Outils_tests.Ouvrir_Form_25904).
     Private Sub Fenetre(action As Action(Of Form_25904), Optional blocs As (String, Double, Double, String)() = Nothing, Optional liste As String = LISTE)
-        Dim chemin = Dessin(If(blocs, PLAN))
-        Principale.Str_mon_dossier_plugins = Dossier
-        File.WriteAllLines(Path.Combine(Dossier, "ZENTALOR-DOSSIER.INIPLS"), {"ZENTALOR-PARAMETRE-V0.1", "LISTE_BLOCS=" & liste})
-        Using t As New Class_DRANERO_Teigha
-            Assert.True(t.Open_DWG(Principale.DWG1, chemin, Principale.lm1))
-        End Using
-        Dim erreur As Exception = Nothing
-        Quand_dialogue(Sub(d)
-                           Try
-                               action(d)
-                           Catch ex As Exception
-                               erreur = ex
-                           End Try
-                           d.Close()
-                       End Sub, "Form_25904")
-        Call New Class_Plugins_FORM.FORM_PLUGINS_ZENTALOR().Executer()
-        If erreur IsNot Nothing Then Throw New Exception(erreur.ToString)
+        Ouvrir_Form_25904(Dossier, Dessin(If(blocs, PLAN)), liste, action)
     End Sub
 
     ' Exécute action sur la prochaine fenêtre modale de ce type (MessageBoxForm, DialogForm des boîtes de fichier de Mono).

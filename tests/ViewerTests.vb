@@ -46,32 +46,11 @@ Public Class ViewerTests
 
     ' Ouvre Form_25904 comme la commande DRANERO.DEV.ZENTALOR et exécute action dans la fenêtre modale, fermée ensuite.
     Private Sub Fenetre_25904(action As Action(Of Form_25904))
-        Dim chemin = Dessin()
-        Principale.Str_mon_dossier_plugins = Dossier
-        File.WriteAllLines(Path.Combine(Dossier, "ZENTALOR-DOSSIER.INIPLS"), {"ZENTALOR-PARAMETRE-V0.1", "LISTE_BLOCS=CAM*\n*LECT"})
-        Using t As New Class_DRANERO_Teigha
-            Assert.True(t.Open_DWG(Principale.DWG1, chemin, Principale.lm1))
-        End Using
-        Dim erreur As Exception = Nothing
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim d = Application.OpenForms.OfType(Of Form_25904).FirstOrDefault(Function(x) x.Visible)
-                                If d Is Nothing Then Exit Sub
-                                tm.Stop() : tm.Dispose()
-                                Try
-                                    action(d)
-                                Catch ex As Exception
-                                    erreur = ex
-                                End Try
-                                d.Close()
-                            End Sub
-        tm.Start()
         Try
-            Call New Class_Plugins_FORM.FORM_PLUGINS_ZENTALOR().Executer()
+            Ouvrir_Form_25904(Dossier, Dessin(), "CAM*\n*LECT", action)
         Finally
             Supprimer_dossier()
         End Try
-        If erreur IsNot Nothing Then Throw New Exception(erreur.ToString)
     End Sub
 
     Private Sub Supprimer_dossier()
