@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Commandes "outils" du Mapping (Class_Liste_Plugins_CHATGPT) : chacune lance une opération de
 ''' Class_DRANERO_Teigha sur le DWG ouvert (Form_Plugins_CAD_V2.DWG1) et l'indique dans le journal.
-''' L'utilisateur enregistre ensuite avec la sauvegarde de la fenêtre principale.
+''' La fenêtre principale sauvegarde ensuite le DWG selon le mode de sauvegarde choisi.
 ''' </summary>
 Public Class Class_Plugins_Divers
 

@@ -34,6 +34,9 @@ Namespace Class_Plugins_FORM
     ''' Ouvre la fenêtre d'étude (Form_Comparaison) sur le DWG en cours (Form_Plugins_CAD_V2.DWG1).
     ''' </summary>
     Public Class FORM_PLUGINS_DRANERO_ETUDE
+        ' La configuration de la fenêtre à sa fermeture (son Str_save), rendue à Load_save à l'ouverture suivante.
+        Friend Shared Str_save_etude As String = ""
+
         Public Sub Executer()
             If Form_Plugins_CAD_V2.DWG1 Is Nothing Then
                 Form_Plugins_CAD_V2.Maj_texte_information_logiciel(Lang.R("Merci d'ouvrir un fichier DWG"), Form_Plugins_CAD_V2.Type_Couleur_texte.Rouge)
@@ -41,8 +44,9 @@ Namespace Class_Plugins_FORM
             End If
             Using Form_Etude As New Form_Comparaison
                 ' Play importe DWG1 puis ouvre la fenêtre en modal.
-                Form_Etude.Load_save("")
+                Form_Etude.Load_save(Str_save_etude)
                 Form_Etude.Play()
+                Str_save_etude = Form_Etude.Str_save
             End Using
         End Sub
     End Class

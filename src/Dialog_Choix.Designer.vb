@@ -117,6 +117,7 @@ Partial Class Dialog_Choix
         '
         Me.ToolStripTextBox_rechercher.Name = "ToolStripTextBox_rechercher"
         Me.ToolStripTextBox_rechercher.Size = New System.Drawing.Size(120, 25)
+        Me.ToolStripTextBox_rechercher.TextBox.MinimumSize = New System.Drawing.Size(120, 0)
         '
         'ToolStripButton2
         '

@@ -534,14 +534,19 @@ Partial Public Class Form_25904
 
     ''' <summary>
     ''' Ouvre le fichier avec l'application associée. Sous Mono (Linux), l'ouverture "shell" d'un
-    ''' document échoue toujours : elle passe alors par xdg-open.
+    ''' document échoue toujours : elle passe alors par xdg-open. Si le document ne peut pas être
+    ''' ouvert (pas de xdg-open, pas d'application associée), le journal le dit en rouge.
     ''' </summary>
     Friend Shared Sub Ouvrir_avec_application_associee(Str_fichier As String)
-        If Environment.OSVersion.Platform = PlatformID.Unix Then
-            Process.Start("xdg-open", """" & Str_fichier & """")
-        Else
-            Process.Start(New ProcessStartInfo(Str_fichier) With {.UseShellExecute = True})
-        End If
+        Try
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                Process.Start("xdg-open", """" & Str_fichier & """")
+            Else
+                Process.Start(New ProcessStartInfo(Str_fichier) With {.UseShellExecute = True})
+            End If
+        Catch ex As Exception
+            Form_Plugins_CAD_V2.Maj_texte_information_logiciel(Lang.R("Impossible d'ouvrir le fichier") & " : " & Str_fichier, Form_Plugins_CAD_V2.Type_Couleur_texte.Rouge)
+        End Try
     End Sub
 
     Private Sub PictureBox_button_afficher_DWG_Click(sender As Object, e As EventArgs) Handles PictureBox_button_afficher_DWG.Click

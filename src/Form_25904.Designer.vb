@@ -249,6 +249,7 @@ Partial Class Form_25904
         Me.ToolStripTextBox_Hauteur_BAT.Name = "ToolStripTextBox_Hauteur_BAT"
         Me.ToolStripTextBox_Hauteur_BAT.ReadOnly = True
         Me.ToolStripTextBox_Hauteur_BAT.Size = New System.Drawing.Size(100, 25)
+        Me.ToolStripTextBox_Hauteur_BAT.TextBox.MinimumSize = New System.Drawing.Size(100, 0)
         '
         'ToolStripSeparator23
         '
@@ -611,6 +612,7 @@ Partial Class Form_25904
         Me.ToolStripTextBox_rechercher_Plugins.Margin = New System.Windows.Forms.Padding(7)
         Me.ToolStripTextBox_rechercher_Plugins.Name = "ToolStripTextBox_rechercher_Plugins"
         Me.ToolStripTextBox_rechercher_Plugins.Size = New System.Drawing.Size(200, 23)
+        Me.ToolStripTextBox_rechercher_Plugins.TextBox.MinimumSize = New System.Drawing.Size(200, 0)
         '
         'ToolStripButton1
         '

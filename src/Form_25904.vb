@@ -96,7 +96,7 @@ Partial Public Class Form_25904
         End If
         ' The length is taken before appending so the coloring starts at the new text.
         Dim Integer_avant As Integer = Me.RichTextBox_Info_Commande_2.Text.Length
-        Me.RichTextBox_Info_Commande_2.AppendText(vbNewLine & Str_texte_a_ajouter)
+        Me.RichTextBox_Info_Commande_2.AppendText(vbLf & Str_texte_a_ajouter)
         Me.RichTextBox_Info_Commande_2.SelectionStart = Integer_avant
         ' The +1 covers the line break, which the RichTextBox stores as one character.
         Me.RichTextBox_Info_Commande_2.SelectionLength = Str_texte_a_ajouter.Length + 1

@@ -101,6 +101,8 @@ Partial Public Class Form_Comparaison
     ''' </summary>
     Private Sub Reset_verification()
         bool_importation_carnet_cable_verif = False
+        ' Sous Mono, vider les colonnes d'une grille défilée vers la droite plante : la cellule courante revient d'abord à la première colonne.
+        If DataGridView_DWG2.CurrentCell IsNot Nothing Then DataGridView_DWG2.CurrentCell = DataGridView_DWG2(DataGridView_DWG2.Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.Visible).Index, DataGridView_DWG2.CurrentCell.RowIndex)
         DataGridView_DWG2.Rows.Clear()
         DataGridView_DWG2.Columns.Clear()
     End Sub
@@ -111,6 +113,8 @@ Partial Public Class Form_Comparaison
     ''' </summary>
     Private Sub Ouvrir_fichier_dwg_verification()
         If Not DWG_TEMP = Nothing Then
+            ' Str_save reprend la configuration en cours (les blocs cochés du DWG 2), relue pour le DWG 2 suivant.
+            Creer_save()
             If Not DWG_TEMP.Filename = "" Then
                 If Form_Plugins_CAD_V2.Save_DWG(DWG_TEMP, True) Then
                     Reset_verification()

@@ -220,6 +220,8 @@ Partial Public Class Form_Comparaison
     Private Sub OuvrirPlusieursFichiersToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OuvrirPlusieursFichiersToolStripMenuItem.Click
 
         If Not DWG_TEMP = Nothing Then
+            ' Str_save reprend la configuration en cours (les blocs cochés du DWG 2), relue pour chaque fichier du lot.
+            Creer_save()
             If Not DWG_TEMP.Filename = "" Then
                 'Demander si l'on sauvegarde le dwg
                 If Form_Plugins_CAD_V2.Save_DWG(DWG_TEMP, True) Then

@@ -310,10 +310,10 @@ Partial Public Class Form_Dossier
 
             ' Reading a cell by a column name the grid lacks throws, so the folio and designation
             ' columns are read only when present. Otherwise they stay "" and the label falls back.
-            If Vérifier_presence_colonne(Str_Nom_du_folio) Then
+            If Form_Plugins_CAD_V2.DataGridView_DWG_BD1.Columns.Contains(Str_Nom_du_folio) Then
                 row_DRANERO_Num_Folio = Form_Plugins_CAD_V2.DataGridView_DWG_BD1.Item(Str_Nom_du_folio, i).Value
             End If
-            If Vérifier_presence_colonne(Str_DESIGNATION_PLAN_1) Then
+            If Form_Plugins_CAD_V2.DataGridView_DWG_BD1.Columns.Contains(Str_DESIGNATION_PLAN_1) Then
                 row_DRANERO_Designation_plan_1 = Form_Plugins_CAD_V2.DataGridView_DWG_BD1.Item(Str_DESIGNATION_PLAN_1, i).Value
             End If
 
@@ -364,8 +364,12 @@ Partial Public Class Form_Dossier
         Next
 
         ' The import below uses Str_Liste_Bloc_DWG_PDG_et_Folio, and the column checks after it
-        ' use the Str_ attribute names, so parameters are loaded first.
-        Iniatliser_Paramétre()
+        ' use the Str_ attribute names, so parameters are loaded first. Without a functions folder
+        ' the opening is cancelled, as Iniatliser_Paramétre's message says.
+        If Not Iniatliser_Paramétre() Then
+            Close()
+            Exit Sub
+        End If
         Dim Parametre_outils_Dossier = New Class_Parametre_outils_Dossier
         Parametre_outils_Dossier.Charger_Parametres_Utilisateur_FromFile_DOSSIER_DWG(Me)
 

@@ -1682,6 +1682,7 @@ Partial Class Form_Dossier
         Me.ToolStripTextBox_rechercher_Paramétre.Margin = New System.Windows.Forms.Padding(7)
         Me.ToolStripTextBox_rechercher_Paramétre.Name = "ToolStripTextBox_rechercher_Paramétre"
         Me.ToolStripTextBox_rechercher_Paramétre.Size = New System.Drawing.Size(139, 23)
+        Me.ToolStripTextBox_rechercher_Paramétre.TextBox.MinimumSize = New System.Drawing.Size(139, 0)
         '
         'ToolStripButton_Annuler_recherche
         '

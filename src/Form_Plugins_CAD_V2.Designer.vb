@@ -229,6 +229,7 @@ Partial Class Form_Plugins_CAD_V2
         Me.ToolStripButton_Les_plugins.Text = "Les plugins :"
         Me.ToolStripTextBox_Rechercher.Name = "ToolStripTextBox_Rechercher"
         Me.ToolStripTextBox_Rechercher.Size = New System.Drawing.Size(160, 25)
+        Me.ToolStripTextBox_Rechercher.TextBox.MinimumSize = New System.Drawing.Size(160, 0)
         Me.ToolStripButton1.Name = "ToolStripButton1"
         Me.ToolStripButton1.Text = "Rechercher"
         Me.ToolStripButton_Annuler_recherche.Name = "ToolStripButton_Annuler_recherche"

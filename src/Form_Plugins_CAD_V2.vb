@@ -95,6 +95,9 @@ Public Class Form_Plugins_CAD_V2
     Private Sub Ouvrir_DWG(ByVal Str_adresse_fichier_dwg As String)
         Using OBJ_DWG As New Class_DRANERO_Teigha
             If OBJ_DWG.Open_DWG(DWG1, Str_adresse_fichier_dwg, lm1) = True Then
+                ' Le dossier du DWG devient le dossier courant, comme la boîte d'ouverture de Windows le laisse :
+                ' les sauvegardes en version (Save_file_version) y écrivent.
+                Directory.SetCurrentDirectory(Path.GetDirectoryName(Path.GetFullPath(Str_adresse_fichier_dwg)))
                 Maj_texte_information_logiciel(Lang.R("Ouverture du fichier DWG") & " : " & Str_adresse_fichier_dwg, Type_Couleur_texte.Vert)
             Else
                 DWG1 = Nothing
@@ -172,6 +175,8 @@ Public Class Form_Plugins_CAD_V2
     '                                          SAUVEGARDE
     '###############################################################################################
 
+    Private Bool_DWG1_sauvegarde As Boolean ' Vrai quand Save_DWG a traité DWG1 pendant la commande en cours
+
     ''' <summary>
     ''' Sauvegarde le DWG selon le mode choisi dans ToolStripComboBox_Save_DWG (0 : automatique, 1 : manuel,
     ''' l'utilisateur confirme). Retourne False si la sauvegarde n'a pas eu lieu (erreur, ou Annuler en mode
@@ -180,6 +185,7 @@ Public Class Form_Plugins_CAD_V2
     ''' </summary>
     Public Function Save_DWG(ByVal db As Database, ByVal Bool_message As Boolean) As Boolean
         If db Is Nothing Then Return False
+        If db Is DWG1 Then Bool_DWG1_sauvegarde = True
         If ToolStripComboBox_Save_DWG.SelectedIndex = 1 Then
             Select Case MsgBox(Lang.R("Souhaitez-vous sauvegarder le fichier") & " " & Path.GetFileName(db.Filename) & " ?", MsgBoxStyle.YesNoCancel, "DRANERO-AppliCAD")
                 Case MsgBoxResult.No
@@ -326,14 +332,16 @@ Public Class Form_Plugins_CAD_V2
             Exit Sub
         End If
         Maj_texte_information_logiciel(Lang.R("Execution") & " : " & Str_cle, Type_Couleur_texte.Noir)
+        Bool_DWG1_sauvegarde = False
         Try
             Methode_Executer.Invoke(Plugin, Nothing)
         Catch ex As Reflection.TargetInvocationException
             Maj_texte_information_logiciel(Str_cle & " : " & ex.InnerException.Message, Type_Couleur_texte.Rouge)
             Exit Sub
         End Try
-        ' Le DWG est ensuite sauvegardé selon le mode choisi (automatique, ou manuel : l'utilisateur confirme).
-        If DWG1 IsNot Nothing Then Save_DWG(DWG1, True)
+        ' Le DWG est ensuite sauvegardé selon le mode choisi (automatique, ou manuel : l'utilisateur confirme),
+        ' sauf si la fenêtre de la commande l'a déjà sauvegardé (la question n'est pas reposée).
+        If DWG1 IsNot Nothing AndAlso Not Bool_DWG1_sauvegarde Then Save_DWG(DWG1, True)
     End Sub
 
 End Class

@@ -101,6 +101,7 @@ Public NotInheritable Class Traduction_Form
             f.Button1.Text = Lang.R("Vérifier")
             f.Label7.Text = Lang.R("Accéder au portail licence ")
             f.Button_Portail_Licence.Text = Lang.R("Gérer ma licence en ligne")
+            f.Cancel_Button.Text = Lang.R("Annuler")
         Catch ex As Exception
         End Try
     End Sub
@@ -688,6 +689,8 @@ Public NotInheritable Class Traduction_Form
             f.ToolStripButton_ouvrir_dossier.Text = Lang.R("Ouvrir un dossier")
             f.ToolStripButton_vider_liste.Text = Lang.R("Vider la liste")
             f.ToolStripButton_open_vers_autocad_all_dwg.Text = Lang.R("Ouvrir les fichiers DWG")
+            f.ToolStripComboBox_Save_DWG.Items(0) = Lang.R("Sauvegarde automatique")
+            f.ToolStripComboBox_Save_DWG.Items(1) = Lang.R("Sauvegarde manuel")
             f.Column_DWG1_Ouvrir.HeaderText = Lang.R("Ouvrir")
             ' On a button column, Text is the caption shown in the cells, separate from
             ' HeaderText, which is why both are set.

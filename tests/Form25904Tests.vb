@@ -242,7 +242,35 @@ Public Class Form25904Tests
                     Assert.False(Rouge(Ligne(f, "A_BADGE_B").Cells("LONGUEUR_DU_CABLE"))) ' "/" accepté
                     Appeler(f.DataGridView_BD1, "OnCellClick", New DataGridViewCellEventArgs(c.ColumnIndex, c.RowIndex))
                     Assert.Contains("Parent inconnu 'XX' pour le tenant 'TD2'.", f.RichTextBox_Info_Commande_2.Text)
+                    ' Chaque ligne ajoutée au journal prend sa couleur, ligne après ligne.
+                    Dim rtb = f.RichTextBox_Info_Commande_2
+                    For i = 1 To 3 : f.Maj_texte_information_logiciel("ligne " & i, Form_25904.Type_Couleur_texte.Rouge) : Next
+                    rtb.Select(rtb.Text.LastIndexOf("ligne 3"), 7)
+                    Assert.Equal(Color.Red, rtb.SelectionColor)
                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub En_sauvegarde_manuelle_la_question_n_est_posee_qu_une_fois()
+        ' Lancée par la liste des commandes de la fenêtre principale : la fenêtre sauvegarde à sa fermeture,
+        ' la fenêtre principale ne redemande pas. Chaque question reçoit Oui.
+        Principale.Show()
+        Principale.ToolStripComboBox_Save_DWG.SelectedIndex = 1
+        Dim g = Principale.DataGridView_Plugins
+        Dim i = g.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(Principale.Column_Plugins_Adresse.Index).Value) = "DRANERO.DEV.ZENTALOR").Index
+        Using tm As New Timer With {.Interval = 50}
+            AddHandler tm.Tick, Sub()
+                                    Dim d = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso x.GetType.Name = "MessageBoxForm")
+                                    If d IsNot Nothing Then d.DialogResult = DialogResult.Yes
+                                End Sub
+            tm.Start()
+            Ouvrir_Form_25904(Dossier, Dessin(PLAN), LISTE, Sub(f) Ligne(f, "CAM_2").Cells("METIER").Value = "CA",
+                              Sub() Appeler(g, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, i)))
+        End Using
+        Principale.ToolStripComboBox_Save_DWG.SelectedIndex = 0
+        Dim journal = Principale.RichTextBox_info_commande.Text
+        journal = journal.Substring(journal.LastIndexOf("DRANERO.DEV.ZENTALOR"))
+        Assert.Equal(1, journal.Split({"Sauvegarde du fichier DWG"}, StringSplitOptions.None).Length - 1)
     End Sub
 
     <Fact>

@@ -23,6 +23,7 @@ Public Class FormComparaisonTests
         Dessin("d1.dwg", "C1|2.5", "C2|4", "C3|1.5")
         Dessin("d2.dwg", "C1|2.5", "C2|6")
         Ouvrir_DWG1("d1.dwg")
+        Class_Plugins_FORM.FORM_PLUGINS_DRANERO_ETUDE.Str_save_etude = ""
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -194,25 +195,34 @@ Public Class FormComparaisonTests
 
 #Region "Travaux"
     <Fact>
-    Public Sub J1_la_commande_ouvre_la_fenetre_sur_le_DWG1_et_restaure_une_sauvegarde()
+    Public Sub J1_la_commande_ouvre_la_fenetre_sur_le_DWG1_et_garde_la_configuration()
         Commande(Sub(f)
                      Assert.Same(f.TabPage_Parametre, f.TabControl_etude_electrique.SelectedTab)
                      Assert.Contains("CABLE", f.CheckedListBox_liste_bloc_DWG1.Items.Cast(Of String))
                      Assert.Equal(0, f.DataGridView_DWG1.Rows.Count)
+                     Assert.Equal({"Merci de sélectionner des blocs pour importer des attributs", "En cours de développement, vérifier vos plans"}, Messages)
+                     ' La configuration choisie est enregistrée comme plugin.
+                     f.RichTextBox_commentaire.Text = "Comparaison câbles"
+                     f.CheckedListBox_liste_bloc_DWG1.SetItemChecked(f.CheckedListBox_liste_bloc_DWG1.Items.IndexOf("CABLE"), True)
+                     Ouvrir_DWG2(f, "d2.dwg")
+                     Fichiers.Enqueue(Chemin("plugin.dranero"))
+                     f.Button_save_as_plugin.PerformClick()
                  End Sub)
-        Assert.Equal({"Merci de sélectionner des blocs pour importer des attributs", "En cours de développement, vérifier vos plans"}, Messages)
-
-        Dim f1 = Ouvrir(SETUP, Sub(f) Assert.Same(f.TabPage_carnet_cables, f.TabControl_etude_electrique.SelectedTab))
-        Assert.Equal("Comparaison câbles", f1.RichTextBox_commentaire.Text)
-        Assert.Equal({"CABLE"}, f1.CheckedListBox_liste_bloc_DWG1.CheckedItems.Cast(Of String))
-        Assert.Equal({"REPERE", "SECTION"}, f1.DataGridView_correspondance.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(2).Value)))
-        Assert.Equal({"C1", "C2", "C3"}, Cles(f1.DataGridView_DWG1, "DRANERO-REPERE_UNIQUE_DWG1"))
+        ' L'ouverture suivante de la commande reprend cette configuration et importe le DWG 1.
+        Commande(Sub(f)
+                     Assert.Same(f.TabPage_carnet_cables, f.TabControl_etude_electrique.SelectedTab)
+                     Assert.Equal("Comparaison câbles", f.RichTextBox_commentaire.Text)
+                     Assert.Equal({"CABLE"}, f.CheckedListBox_liste_bloc_DWG1.CheckedItems.Cast(Of String))
+                     Assert.Equal(3, f.DataGridView_DWG1.Rows.Count)
+                 End Sub)
         Assert.Contains("CABLE", Principal.RichTextBox_info_commande.Text)
     End Sub
 
     <Fact>
-    Public Sub J2_choisir_les_blocs_et_la_correspondance()
-        Ouvrir("", Sub(f)
+    Public Sub J2_choisir_les_blocs_et_la_correspondance_puis_verifier_un_lot()
+        Dessin("f_ok.dwg", "C1|2.5", "C2|4", "C3|1.5")
+        Dessin("f_err.dwg", "C1|2.5", "C2|6", "C3|1.5")
+        Commande(Sub(f)
                        f.CheckedListBox_liste_bloc_DWG1.SetItemChecked(f.CheckedListBox_liste_bloc_DWG1.Items.IndexOf("CABLE"), True)
                        f.Button_actualiser_fichier_1.PerformClick()
                        Fichiers.Enqueue(Chemin("d2.dwg"))
@@ -228,6 +238,12 @@ Public Class FormComparaisonTests
                        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(m, {New DataGridViewCellEventArgs(0, 0)})
                        Assert.Equal({"C1", "C2", "C3"}, Cles(f.DataGridView_DWG1, "DRANERO-REPERE_UNIQUE_DWG1").Where(Function(k) k <> ""))
                        Assert.Equal({"C1", "C2"}, Cles(f.DataGridView_DWG2, "DRANERO-REPERE_UNIQUE_DWG2").Where(Function(k) k <> ""))
+                       ' Lot de DWG 2 avec les blocs cochés : le fichier qui diffère arrête la vérification.
+                       Fichiers.Enqueue(String.Join(" ", {"f_ok.dwg", "f_err.dwg"}.Select(Function(n) """" & Chemin(n) & """")))
+                       f.OuvrirPlusieursFichiersToolStripMenuItem.PerformClick()
+                       Assert.Contains(Chemin("f_ok.dwg") & " - OK", Journal(f))
+                       Assert.DoesNotContain(Chemin("f_err.dwg") & " - OK", Journal(f))
+                       Assert.Contains("C2", Cles(f.DataGridView_DWG2, "REPERE"))
                        ' Ligne ajoutée, nom de colonne choisi dans la liste du DWG 1.
                        f.Button_Ajouter_ligne.PerformClick()
                        m.CurrentCell = m(1, 2)
@@ -393,21 +409,33 @@ Public Class FormComparaisonTests
                           f.ToolStripButton5.PerformClick()
                           Assert.Equal("5", Valeur("d1.dwg", "C2", "SECTION"))
                           Assert.Equal("7", Valeur("d2.dwg", "C1", "SECTION"))
+                          ' Le tableau du DWG 2 défilé vers la droite (colonnes élargies) puis effacé.
+                          Dim g2 = f.DataGridView_DWG2
+                          For Each c As DataGridViewColumn In g2.Columns : c.Width = 600 : Next
+                          g2.CurrentCell = g2(g2.Columns.Cast(Of DataGridViewColumn).Last(Function(c) c.Visible).Index, 0)
+                          Application.DoEvents()
+                          Assert.True(g2.HorizontalScrollingOffset > 0)
+                          f.ToolStripButton_effacer_tableau_verif.PerformClick()
+                          Application.DoEvents()
+                          Assert.Equal(0, f.DataGridView_DWG2.ColumnCount)
                       End Sub)
     End Sub
 
     <Fact>
     Public Sub J13_le_texte_de_sauvegarde_est_cree_et_relu()
         Dim fichier = Chemin("plugin.dranero")
-        Dim f1 = Ouvrir(SETUP, Sub(f)
-                                   Ouvrir_DWG2(f, "d2.dwg")
-                                   Fichiers.Enqueue(fichier)
-                                   f.TabControl_etude_electrique.SelectedTab = f.TabPage_Parametre
-                                   f.Button_save_as_plugin.PerformClick()
-                               End Sub)
-        Assert.Equal(SETUP, f1.Str_save)
+        Class_Plugins_FORM.FORM_PLUGINS_DRANERO_ETUDE.Str_save_etude = SETUP
+        Commande(Sub(f)
+                     Assert.Equal({"REPERE", "SECTION"}, f.DataGridView_correspondance.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(2).Value)))
+                     Assert.Equal({"C1", "C2", "C3"}, Cles(f.DataGridView_DWG1, "DRANERO-REPERE_UNIQUE_DWG1"))
+                     Ouvrir_DWG2(f, "d2.dwg")
+                     Fichiers.Enqueue(fichier)
+                     f.TabControl_etude_electrique.SelectedTab = f.TabPage_Parametre
+                     f.Button_save_as_plugin.PerformClick()
+                     Assert.Contains("Création Save Temp OK", Journal(f))
+                 End Sub)
         Assert.Equal(SETUP, File.ReadAllText(fichier))
-        Assert.Contains("Création Save Temp OK", Journal(f1))
+        Assert.Equal(SETUP, Class_Plugins_FORM.FORM_PLUGINS_DRANERO_ETUDE.Str_save_etude)
     End Sub
 #End Region
 

@@ -238,7 +238,7 @@ Public Class FormDossierTests
                            ' espace objet en ordre de lecture, puis les présentations
                            Dim ordre = Enumerable.Range(0, f.CheckedListBox_Cartouches.Items.Count).Select(Function(i) N_plan_de(f, i)).ToList()
                            Assert.Equal({"P1", "P2", "P3", "P4", "P5"}, ordre)
-                           Assert.StartsWith("MODEL - CARTOUCHE - ", f.CheckedListBox_Cartouches.Items(0).ToString)
+                           Assert.StartsWith("MODEL - FOLIO : F1 - ", f.CheckedListBox_Cartouches.Items(0).ToString)
                            Assert.StartsWith("PAPIER - Plan RDC - ", f.CheckedListBox_Cartouches.Items(3).ToString)
                            Assert.Equal(5, f.CheckedListBox_Cartouches.CheckedItems.Count)
                            ' valeur commune, * si les folios diffèrent, vide et grisé si l'attribut manque
@@ -377,7 +377,7 @@ Public Class FormDossierTests
         Dim a = Lire_attributs(Principale.DWG1)
         Assert.Equal("Plan RDC", a("P4")("DESIGNATION_1"))
         Assert.Equal("Plan R+1", a("P5")("DESIGNATION_1"))
-        Assert.Equal("CARTOUCHE", a("P1")("DESIGNATION_1"))
+        Assert.Equal("FOLIO : F1", a("P1")("DESIGNATION_1"))
     End Sub
 
     <Fact>
@@ -488,6 +488,27 @@ Public Class FormDossierTests
                            Cocher_seul(f, 0)
                        End Sub)
         Assert.Equal("SAUVEE", Relire_fichier()("P5")("SOCIETE"))
+    End Sub
+
+    <Fact>
+    Public Sub Model_sheet_without_folio_column_is_labelled_by_its_designation()
+        Ecrire_parametres(Dossier, 90, "Str_Nom_du_folio=SANS_FOLIO")
+        Ouvrir_dossier(Sub(f) Assert.StartsWith("MODEL - D1 - ", f.CheckedListBox_Cartouches.Items(0).ToString))
+    End Sub
+
+    <Fact>
+    Public Sub Without_functions_folder_the_opening_stops_and_the_program_goes_on()
+        Principale.Str_mon_dossier_plugins = ""
+        ' Dialog_Paramétre est fermé par Annuler, le dossier reste vide.
+        Using t As New Timer With {.Interval = 50}
+            AddHandler t.Tick, Sub()
+                                   Application.OpenForms.OfType(Of Dialog_Paramétre).FirstOrDefault(Function(d) d.Visible)?.Cancel_Button.PerformClick()
+                                   Fermer_messages()
+                               End Sub
+            t.Start()
+            Call New Class_Plugins_Dossier.FORM_DOSSIER_DWG().Executer()
+        End Using
+        Assert.Empty(Application.OpenForms.OfType(Of Form_Dossier))
     End Sub
 
     <Fact>

@@ -139,8 +139,13 @@ Public Class MainWindowTests
             d.RadioButton_EN.Checked = True
             d.OK_Button.PerformClick()
         End Using
-        ' La fenêtre déjà ouverte repasse par sa traduction.
+        ' La fenêtre déjà ouverte repasse par sa traduction, modes de sauvegarde compris.
         Assert.Equal("Open a folder", f1.ToolStripButton_ouvrir_dossier.Text)
+        Assert.Equal({"Automatic save", "Manual save"}, f1.ToolStripComboBox_Save_DWG.Items.Cast(Of String))
+        Using d As New Dialog_Paramétre
+            d.Show()
+            Assert.Equal("Cancel", d.Cancel_Button.Text)
+        End Using
         Plugins_CAD_V2.My.MyProject.Forms.Form_Plugins_CAD_V2 = Nothing
 
         Dim f2 = Fenetre()
@@ -154,6 +159,7 @@ Public Class MainWindowTests
         Dim f = Fenetre()
         Dim g = f.DataGridView_Plugins
         Assert.Equal(Class_Liste_Plugins_CHATGPT.Mapping.Count, g.Rows.Count)
+        Assert.True(f.ToolStripTextBox_Rechercher.Width > 0)
         Dim ligne = g.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(f.Column_Plugins_Adresse.Index).Value) = "DRANERO.Dossier.OpenFolderDWG")
         Assert.Equal("Dossier", ligne.Cells(f.Column_Plugins_Categorie.Index).Value)
         Assert.Equal("OpenFolderDWG", ligne.Cells(f.Column_Plugins_Nom_plugin.Index).Value)
@@ -181,6 +187,21 @@ Public Class MainWindowTests
             relu.ReadDwgFile(chemin, FileOpenMode.OpenForReadAndAllShare, False, "")
             Assert.Equal({"Circle"}, Entites(relu))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Function_folder_that_cannot_be_opened_is_reported_in_red()
+        ' Pas de xdg-open dans le PATH : l'ouverture échoue, le journal le dit et le programme continue.
+        Dim ancien = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", Dossier_temp)
+        Try
+            Dim f = Fenetre()
+            f.Str_mon_dossier_plugins = Dossier_temp
+            f.OuvrirMonDossierFonctionToolStripMenuItem.PerformClick()
+            Assert.Contains("Impossible d'ouvrir le fichier : " & Dossier_temp, f.RichTextBox_info_commande.Text)
+        Finally
+            Environment.SetEnvironmentVariable("PATH", ancien)
+        End Try
     End Sub
 
     <Fact>

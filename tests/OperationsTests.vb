@@ -348,8 +348,8 @@ Public Class OperationsTests
     <Fact>
     Public Sub Version_and_DXF_saves_read_back()
         Dim chemin = Creer_dessin("plan")
-        Dim db = Ouvrir(chemin)
-        Directory.SetCurrentDirectory(Dossier)
+        ' Ouvert par la fenêtre principale : les versions sont écrites dans le dossier du dessin.
+        F().Ouvrir_fichier_DWG(chemin)
         Call New Class_Plugins_Divers.Supprimer_all_points().Executer()
         Call New Class_Plugins_Divers.Modifier_version_DWG_en_2007().Executer()
         Using relu = Relire(chemin)

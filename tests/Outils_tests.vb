@@ -5,8 +5,8 @@ Friend Module Outils_tests
 
     ' Ouvre le dessin comme DWG1, écrit la liste des blocs dans le dossier fonction, lance la commande
     ' DRANERO.DEV.ZENTALOR et exécute action dans la fenêtre modale ouverte, qui est ensuite fermée.
-    ' Une erreur levée dans action est relancée après la fermeture.
-    Friend Sub Ouvrir_Form_25904(dossier As String, chemin As String, liste As String, action As Action(Of Form_25904))
+    ' Une erreur levée dans action est relancée après la fermeture. lancer remplace l'appel direct de la commande.
+    Friend Sub Ouvrir_Form_25904(dossier As String, chemin As String, liste As String, action As Action(Of Form_25904), Optional lancer As Action = Nothing)
         Dim Principale = Plugins_CAD_V2.My.MyProject.Forms.Form_Plugins_CAD_V2
         Principale.Str_mon_dossier_plugins = dossier
         File.WriteAllLines(Path.Combine(dossier, "ZENTALOR-DOSSIER.INIPLS"), {"ZENTALOR-PARAMETRE-V0.1", "LISTE_BLOCS=" & liste})
@@ -27,7 +27,8 @@ Friend Module Outils_tests
                                 f.Close()
                             End Sub
         tm.Start()
-        Call New Class_Plugins_FORM.FORM_PLUGINS_ZENTALOR().Executer()
+        If lancer Is Nothing Then lancer = Sub() Call New Class_Plugins_FORM.FORM_PLUGINS_ZENTALOR().Executer()
+        lancer()
         If erreur IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(erreur).Throw()
     End Sub
 
