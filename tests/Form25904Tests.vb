@@ -254,7 +254,7 @@ Public Class Form25904Tests
     Public Sub En_sauvegarde_manuelle_la_question_n_est_posee_qu_une_fois()
         ' Lancée par la liste des commandes de la fenêtre principale : la fenêtre sauvegarde à sa fermeture,
         ' la fenêtre principale ne redemande pas. Chaque question reçoit Oui.
-        Principale.Show()
+        Principale.ActualiserFonctionToolStripMenuItem.PerformClick()
         Principale.ToolStripComboBox_Save_DWG.SelectedIndex = 1
         Dim g = Principale.DataGridView_Plugins
         Dim i = g.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(Principale.Column_Plugins_Adresse.Index).Value) = "DRANERO.DEV.ZENTALOR").Index
@@ -270,7 +270,7 @@ Public Class Form25904Tests
         Principale.ToolStripComboBox_Save_DWG.SelectedIndex = 0
         Dim journal = Principale.RichTextBox_info_commande.Text
         journal = journal.Substring(journal.LastIndexOf("DRANERO.DEV.ZENTALOR"))
-        Assert.Equal(1, journal.Split({"Sauvegarde du fichier DWG"}, StringSplitOptions.None).Length - 1)
+        Assert.Equal(1, journal.Split({Lang.R("Sauvegarde du fichier DWG")}, StringSplitOptions.None).Length - 1)
     End Sub
 
     <Fact>
