@@ -11,6 +11,7 @@ Public Class ChatUiControlModern
     Private ReadOnly pnlMessages As FlowLayoutPanel
     Private ReadOnly pnlBoutons As FlowLayoutPanel
     Private _currentRightHost As FlowLayoutPanel = Nothing
+    Private _questionEnCours As TaskCompletionSource(Of String) = Nothing
     Public Event ChoixClique As EventHandler(Of String)
 
 
@@ -105,6 +106,9 @@ Public Class ChatUiControlModern
         pnlBoutons.Controls.Clear()
         _currentRightHost = Nothing
         _log.Clear()
+        Dim enCours = _questionEnCours
+        _questionEnCours = Nothing
+        If enCours IsNot Nothing Then enCours.TrySetResult(String.Empty)
     End Sub
 
     Private Function StartQuestionRow(botTexte As String) As FlowLayoutPanel
@@ -138,11 +142,11 @@ Public Class ChatUiControlModern
     End Function
 
     Private Sub AddUserOnCurrentRow(texte As String)
-        _log.Add(ChatEntry.User(texte))
         ' With no open question row, the answer is shown as its own right-aligned bubble.
         If _currentRightHost Is Nothing Then
             UserDire(texte)
         Else
+            _log.Add(ChatEntry.User(texte))
             _currentRightHost.Controls.Add(CreerBulle(texte, estBot:=False))
             ScrollToBottom()
         End If
@@ -186,7 +190,7 @@ Public Class ChatUiControlModern
     ' ========= Barre inférieure : boutons =========
     Public Sub AfficherChoix(choix As IEnumerable(Of String))
         ' Earlier choices are removed, so only the current question's options can be clicked.
-        pnlBoutons.Controls.Clear()
+        ViderBoutons()
         For Each c In choix
             ' Each button's handler uses its own choice text.
             Dim v = c
@@ -199,7 +203,7 @@ Public Class ChatUiControlModern
         Next
     End Sub
     Public Sub EffacerChoix()
-        pnlBoutons.Controls.Clear()
+        ViderBoutons()
     End Sub
 
 
@@ -268,6 +272,7 @@ Public Class ChatUiControlModern
         Dim hostRight = StartQuestionRow(question)
 
         Dim tcs As New TaskCompletionSource(Of String)()
+        _questionEnCours = tcs
 
         Dim handler As EventHandler(Of String) = Nothing
         ' The handler removes itself on the first click, so later ChoixClique events cannot reach
@@ -284,6 +289,7 @@ Public Class ChatUiControlModern
         ' After the answer, the buttons are cleared and the row is detached. Any later answer then
         ' gets its own standalone bubble instead of joining this question's row.
         Dim selection As String = Await tcs.Task
+        RemoveHandler Me.ChoixClique, handler
         EffacerChoix()
         _currentRightHost = Nothing
         Return selection
@@ -294,7 +300,7 @@ Public Class ChatUiControlModern
         Dim hostRight = StartQuestionRow(question)
 
         ' champ texte + boutons Valider/Annuler
-        pnlBoutons.Controls.Clear()
+        ViderBoutons()
 
         ' The width is capped at 520 and leaves 220 px for the two buttons. For a width of 600,
         ' the box is 380 wide.
@@ -309,6 +315,7 @@ Public Class ChatUiControlModern
         pnlBoutons.Controls.Add(btnCancel)
 
         Dim tcs As New TaskCompletionSource(Of String)()
+        _questionEnCours = tcs
 
         Dim validate As Action =
         Sub()
@@ -401,8 +408,20 @@ Public Class ChatUiControlModern
         btn.FlatAppearance.BorderColor = Color.FromArgb(220, 222, 226)
         AddHandler btn.MouseEnter, Sub() btn.BackColor = Color.FromArgb(245, 247, 250)
         AddHandler btn.MouseLeave, Sub() btn.BackColor = Color.White
+        Dim police = btn.Font
+        AddHandler btn.Disposed, Sub() police.Dispose()
         Return btn
     End Function
+
+    Private Sub ViderBoutons()
+        Dim anciens(pnlBoutons.Controls.Count - 1) As Control
+        pnlBoutons.Controls.CopyTo(anciens, 0)
+        pnlBoutons.Controls.Clear()
+        ' Disposal waits until the current event has finished, as a control may be removed from
+        ' within its own handler.
+        Dim liberer As Action = Sub() Array.ForEach(anciens, Sub(c) c.Dispose())
+        If IsHandleCreated Then BeginInvoke(liberer) Else liberer()
+    End Sub
 
     Private Sub ScrollToBottom()
         If pnlMessages.Controls.Count > 0 Then
