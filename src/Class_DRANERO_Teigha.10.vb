@@ -336,14 +336,14 @@ Partial Public Class Class_DRANERO_Teigha
                                             If BlocEstValide(name, Str_texte_nom_bloc_contient) Then
                                                 ' Test si existe DEJA
                                                 Dim bool_bloc_pret_creation As Boolean = True
-                                                ' Duplicates are detected by handle alone, not by
-                                                ' drawing name. A block from another drawing whose
-                                                ' handle equals one already in the grid is not
+                                                ' Duplicates are detected by handle and drawing name
+                                                ' together. A block from another drawing whose
+                                                ' handle equals one already in the grid is still
                                                 ' added. Each check scans every existing row.
                                                 If Bool_verifier_doublon_handle Then
                                                     Dim Int2 As Integer
                                                     For Int2 = 0 To DataGridView_Blocs.RowCount - 1
-                                                        If DataGridView_Blocs("DRANERO-HANDLE", Int2).Value = Id_Objet.Handle.ToString Then
+                                                        If DataGridView_Blocs("DRANERO-HANDLE", Int2).Value = Id_Objet.Handle.ToString AndAlso DataGridView_Blocs("DRANERO-DWG", Int2).Value = Str_Name_DWG Then
                                                             bool_bloc_pret_creation = False
                                                             Exit For
                                                         End If
