@@ -470,7 +470,7 @@ Partial Public Class Class_DRANERO_Teigha
     ''' </summary>
     Public Sub Bloc_forcer_couleur_ByBlock(ByRef db As Database)
 
-        Dim form_choix As New Dialog_Choix(Lang.R("Merci de définir les blocs à réimporter pour modifier les attributs"))
+        Using form_choix As New Dialog_Choix(Lang.R("Merci de définir les blocs à réimporter pour modifier les attributs"))
 
 
         Using formDRANERO As New Class_DRANERO_Teigha
@@ -548,6 +548,7 @@ Partial Public Class Class_DRANERO_Teigha
 
             End Using
         End If
+        End Using
 
     End Sub
 
