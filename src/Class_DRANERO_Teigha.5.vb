@@ -303,9 +303,8 @@ Partial Public Class Class_DRANERO_Teigha
             Dim bt As BlockTable =
             trans.GetObject(db.BlockTableId, OpenMode.ForWrite, False, True)
 
-            ' The logged total counts only Face and PolyFaceMesh erased in model space. Solid3d
-            ' and Surface erasures are not counted, and nothing in this method increments
-            ' cntBlocks.
+            ' The logged total counts Face, PolyFaceMesh, Solid3d and Surface erasures in model
+            ' space (cntModelSpace) and in block definitions (cntBlocks).
             Dim cntModelSpace As Integer = 0
             Dim cntBlocks As Integer = 0
 
@@ -330,11 +329,11 @@ Partial Public Class Class_DRANERO_Teigha
                                 End If
 
                                 If t = "Solid3d" Then
-                                    ent.Erase()
+                                    ent.Erase() : cntModelSpace += 1
                                 End If
 
                                 If t = "Surface" Then
-                                    ent.Erase()
+                                    ent.Erase() : cntModelSpace += 1
                                 End If
                             End Using
                         Catch
@@ -366,10 +365,10 @@ Partial Public Class Class_DRANERO_Teigha
                                 Dim t As String = ""
                                 Try : t = ent.GetType().Name : Catch : End Try
 
-                                If t = "Face" Then ent.Erase()
-                                If t = "Solid3d" Then ent.Erase()
-                                If t = "PolyFaceMesh" Then ent.Erase()
-                                If t = "Surface" Then ent.Erase()
+                                If t = "Face" Then ent.Erase() : cntBlocks += 1
+                                If t = "Solid3d" Then ent.Erase() : cntBlocks += 1
+                                If t = "PolyFaceMesh" Then ent.Erase() : cntBlocks += 1
+                                If t = "Surface" Then ent.Erase() : cntBlocks += 1
                             End Using
                         Next
                     End Using
@@ -523,8 +522,9 @@ Partial Public Class Class_DRANERO_Teigha
                 For Each tsId As ObjectId In tst
                     Using ts As TextStyleTableRecord = trans.GetObject(tsId, OpenMode.ForWrite, False, True)
                         ' Only the file name is replaced. The big font file and the font
-                        ' descriptor of each style stay as they were.
-                        ts.FileName = "arial.ttf"
+                        ' descriptor of each style stay as they were. Shape-file styles are
+                        ' left as they are.
+                        If Not ts.IsShapeFile Then ts.FileName = "arial.ttf"
                     End Using
                 Next
             End Using

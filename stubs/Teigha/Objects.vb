@@ -285,6 +285,7 @@ Namespace Teigha.DatabaseServices
         Friend Typeface As String = ""
         Friend FBold, FItalic As Boolean
         Friend FCharset, FPitch As Integer
+        Friend ShapeFile As Boolean
         Public Sub New()
         End Sub
         Public Property FileName As String
@@ -301,6 +302,14 @@ Namespace Teigha.DatabaseServices
             End Get
             Set(value As String)
                 Touch() : BigFont = value
+            End Set
+        End Property
+        Public Property IsShapeFile As Boolean
+            Get
+                Return ShapeFile
+            End Get
+            Set(value As Boolean)
+                Touch() : ShapeFile = value
             End Set
         End Property
         Public Property Font As Teigha.GraphicsInterface.FontDescriptor
