@@ -88,9 +88,8 @@ Partial Public Class Class_DRANERO_Teigha
                     Using Bloc As BlockTableRecord = CType(tr.GetObject(blkId, OpenMode.ForWrite), BlockTableRecord)
 
                         ' Only block records with a known extent are scanned. Layout records are
-                        ' not filtered out here, so model space is counted and cleared like any
-                        ' block.
-                        If Bloc.Bounds.HasValue Then
+                        ' skipped, so model space and paper space are left as they are.
+                        If Bloc.Bounds.HasValue AndAlso Not Bloc.IsLayout Then
 
                             ' ignorer les XREF
                             If Bloc.IsFromExternalReference = False Then
@@ -102,9 +101,9 @@ Partial Public Class Class_DRANERO_Teigha
                                         While itr.MoveNext()
                                             Try
                                                 'pour chaque objet dans block de TEIGH
-                                                blkId = itr.Current
+                                                Dim entId As ObjectId = itr.Current
 
-                                                Using dbObj As DBObject = tr.GetObject(blkId, Teigha.DatabaseServices.OpenMode.ForWrite, False, True)
+                                                Using dbObj As DBObject = tr.GetObject(entId, Teigha.DatabaseServices.OpenMode.ForWrite, False, True)
                                                     Try
                                                         Dim Type_objet As String = ""
                                                         Type_objet = dbObj.GetType().Name
@@ -152,9 +151,9 @@ Partial Public Class Class_DRANERO_Teigha
                                             While itr.MoveNext()
                                                 Try
                                                     'pour chaque objet dans block de TEIGH
-                                                    blkId = itr.Current
+                                                    Dim entId As ObjectId = itr.Current
 
-                                                    Using dbObj As DBObject = tr.GetObject(blkId, Teigha.DatabaseServices.OpenMode.ForWrite, False, True)
+                                                    Using dbObj As DBObject = tr.GetObject(entId, Teigha.DatabaseServices.OpenMode.ForWrite, False, True)
                                                         Try
                                                             Dim Type_objet As String = ""
                                                             Type_objet = dbObj.GetType().Name
@@ -566,5 +565,6 @@ Partial Public Class Class_DRANERO_Teigha
                 ta.Commit()
             End Using
         End If
+        DIALOG_choix.Dispose()
     End Sub
 End Class
