@@ -92,6 +92,7 @@ Partial Public Class Class_DRANERO_Teigha
                                     End If
                                 End Using
                             Catch ex As System.Exception
+                                Form_Plugins_CAD_V2.Maj_texte_information_logiciel(Lang.R("Importation info Dynamiques : ") & ex.Message, Form_Plugins_CAD_V2.Type_Couleur_texte.Noir)
                             End Try
                         End While
                     End Using
@@ -140,9 +141,8 @@ Partial Public Class Class_DRANERO_Teigha
                 Using Class_DRANERO_Teigha As New Class_DRANERO_Teigha
                     Class_DRANERO_Teigha.Ajouter_colonne_datagridview(DataGridView_Attributs, (dbproperty(pr).PropertyName), True)
                 End Using
-                ' A property whose Value is Nothing throws here. The exception ends this
-                ' block's remaining properties.
-                DataGridView_Attributs.Item(dbproperty(pr).PropertyName, Int_row).Value = dbproperty(pr).Value.ToString
+                ' A property whose Value is Nothing is written as an empty string.
+                DataGridView_Attributs.Item(dbproperty(pr).PropertyName, Int_row).Value = Convert.ToString(dbproperty(pr).Value)
             Next
         End Using
     End Sub
