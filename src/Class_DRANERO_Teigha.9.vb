@@ -29,13 +29,13 @@ Partial Public Class Class_DRANERO_Teigha
 
                 Using btr As BlockTableRecord = tr.GetObject(bt(BlockTableRecord.ModelSpace), OpenMode.ForWrite)
 
+                    Dim bool_bloc_trouve As Boolean = False
                     For Each id In btr
 
                         Try
                             ' Each entity is handled in its own Try so that one failing entity
                             ' does not stop the scan. An error part-way through the matching block
-                            ' keeps the changes already made to it, because the transaction is
-                            ' still committed.
+                            ' is passed on to the caller and the transaction is not committed.
                             Using obj As DBObject = tr.GetObject(id, OpenMode.ForWrite)
                                 ' Utilisez le ObjectId ici
                                 Dim TypeName As String = ""
@@ -55,6 +55,7 @@ Partial Public Class Class_DRANERO_Teigha
                                         ' reference in a paper layout is never found, and the
                                         ' method commits without changes.
                                         If blockref.Handle.ToString = handle_id Then
+                                            bool_bloc_trouve = True
 
                                             Dim Couleur_blk As New Class_Attributs
 
@@ -135,7 +136,7 @@ Partial Public Class Class_DRANERO_Teigha
                                 End If
                             End Using
                         Catch
-
+                            If bool_bloc_trouve Then Throw
                         End Try
                     Next
                 End Using
