@@ -77,7 +77,7 @@ Public Class Class_Fichier_Ini
             ' Every matching key in every matching section is updated; Exit For leaves only the
             ' inner loop.
             For Each xe As Object In Liste_NOEUD
-                For Each xn As XmlElement In xe.ChildNodes
+                For Each xn As XmlNode In xe.ChildNodes
                     If xn.LocalName = Str_Name_Valeur Then
                         xn.InnerText = Str_Valeur
                         Bln_Trouv_Valeur = True
