@@ -84,6 +84,7 @@ Partial Public Class Form_25904
                     nodeByTenant(child) = childNode
                 Else
                     If childNode.Parent IsNot parentNode Then
+                        childNode.Remove()
                         parentNode.Nodes.Add(childNode)
                     End If
                 End If
