@@ -560,7 +560,8 @@ Partial Public Class Form_25904
 
         Else
             If My_Dialog_viewer.Visible = False Then
-                ' HandlePicked is subscribed again each time a hidden viewer is shown again.
+                ' HandlePicked is unsubscribed, then subscribed again, so a single subscription remains.
+                RemoveHandler My_Dialog_viewer.HandlePicked, AddressOf OnViewerHandlePicked
                 AddHandler My_Dialog_viewer.HandlePicked, AddressOf OnViewerHandlePicked
                 My_Dialog_viewer.Show(Me)
             End If
