@@ -65,7 +65,7 @@ Public Module RichTextBoxExtensions
         Dim index As Integer = rtb.GetCharIndexFromPosition(New Point(1, rtb.ClientSize.Height - 2))
         Dim lineNumber As Integer = rtb.GetLineFromCharIndex(index)
         ' A last visible line within two lines of the end still counts as the bottom.
-        Return lineNumber >= rtb.Lines.Length - 2
+        Return lineNumber >= rtb.GetLineFromCharIndex(rtb.TextLength) - 1
     End Function
 
     Public Sub TrimHead(ByVal rtb As RichTextBox, ByVal maxChars As Integer, ByVal keepTailChars As Integer)
