@@ -121,7 +121,10 @@ Partial Public Class Form_25904
         Form_Plugins_CAD_V2.RichTextBox_Externe = RichTextBox_Info_Commande_2
 
         ' Must run before the import, which reads Str_Liste_Bloc_DWG_Autres.
-        Iniatliser_Paramétre()
+        If Not Iniatliser_Paramétre() Then
+            Bool_en_cours_d_importation = False
+            Exit Sub
+        End If
         Form_Plugins_CAD_V2.Maj_texte_information_logiciel("Importation DWG", Form_Plugins_CAD_V2.Type_Couleur_texte.Noir)
 
         'Importer données DWG
