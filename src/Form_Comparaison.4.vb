@@ -392,12 +392,16 @@ Partial Public Class Form_Comparaison
         On Error Resume Next
 
         If Mydatagridview_DWG1.Rows.Count = 0 Then
+            Bool_en_cours_d_importation = False
             Exit Sub
         ElseIf Mydatagridview_DWG2.Rows.Count = 0 Then
+            Bool_en_cours_d_importation = False
             Exit Sub
         ElseIf Mydatagridview_DWG1.Columns.Count = 0 Then
+            Bool_en_cours_d_importation = False
             Exit Sub
         ElseIf Mydatagridview_DWG2.Columns.Count = 0 Then
+            Bool_en_cours_d_importation = False
             Exit Sub
         Else
 
