@@ -175,6 +175,7 @@ Partial Public Class Form_Comparaison
                 If My_DataGridView.Columns(j).Name.Contains("DRANERO") = False Then
                     If My_DataGridView.Item(j, i).Style.BackColor = Color.LightYellow Then 'jaune designe une cellule non touvable de l'autre cote
                         bool_ligne_correct = True
+                        bool_contien_aumoin_une_erreur = True
                     End If
                 End If
                 If My_DataGridView.Columns(j).Name.Contains("DRANERO") = False Then
@@ -284,7 +285,7 @@ Partial Public Class Form_Comparaison
         Dim str_resultat As String
         Dim l As Integer
         Dim k As Integer
-        l = 0
+        l = Math.Min(0, My_DataGridView_A_modifier.SelectedCells.Count - 1)
         ' With bool_All_select False, only the first selected cell is processed. With True, every
         ' selected cell is processed.
         If bool_All_select = True Then
