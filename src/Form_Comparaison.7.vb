@@ -254,10 +254,12 @@ Partial Public Class Form_Comparaison
 
                 Using Class_DRANERO_Teigha As New Class_DRANERO_Teigha
                     With Class_DRANERO_Teigha
-                        ' If the file fails to open, loading and checking are skipped, but
-                        ' Verification_option and the cleanup below still run on the grids as they
-                        ' are.
-                        If .Open_DWG(DWG_TEMP, OpenFileDialog_DWG.FileNames(i), lm_TEMP, False) Then
+                        ' If the file fails to open, the failure is logged and the batch goes on
+                        ' with the next file.
+                        If Not .Open_DWG(DWG_TEMP, OpenFileDialog_DWG.FileNames(i), lm_TEMP, False) Then
+                            Form_Plugins_CAD_V2.Maj_texte_information_logiciel(Lang.R("Impossible d'ouvrir le fichier ") & OpenFileDialog_DWG.FileNames(i), Form_Plugins_CAD_V2.Type_Couleur_texte.Rouge)
+                            Continue For
+                        Else
 
                             'Maj texte
                             Form_Plugins_CAD_V2.Maj_texte_information_logiciel("↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓", Form_Plugins_CAD_V2.Type_Couleur_texte.Vert)
@@ -285,7 +287,7 @@ Partial Public Class Form_Comparaison
                     Exit Sub
                 End If
                 Form_Plugins_CAD_V2.Maj_texte_information_logiciel("↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓↓", Form_Plugins_CAD_V2.Type_Couleur_texte.Vert)
-                Form_Plugins_CAD_V2.Maj_texte_information_logiciel(Lang.R("Fichier " & OpenFileDialog_DWG.FileNames(i) & " - OK "), Form_Plugins_CAD_V2.Type_Couleur_texte.Vert)
+                Form_Plugins_CAD_V2.Maj_texte_information_logiciel(Lang.R("Fichier ") & OpenFileDialog_DWG.FileNames(i) & Lang.R(" - OK "), Form_Plugins_CAD_V2.Type_Couleur_texte.Vert)
                 Form_Plugins_CAD_V2.Maj_texte_information_logiciel("↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑", Form_Plugins_CAD_V2.Type_Couleur_texte.Vert)
 
             Next
@@ -366,10 +368,9 @@ Partial Public Class Form_Comparaison
                         bool_traiter_cette_ligne = True
                     End If
                     If bool_traiter_cette_ligne = True Then
-                        ' The check is a substring search on the joined list, so a tenant whose
-                        ' text appears inside one already listed is not counted again; for example
-                        ' "A1" is skipped after "A12".
-                        If Not str_liste_tenant.Contains(DataGridView_DWG1.Item(9, j).Value) Then
+                        ' The check looks for the whole line in the joined list, so a tenant is
+                        ' counted once and "A1" is still counted after "A12".
+                        If Not (str_liste_tenant & vbCrLf).Contains(vbCrLf & DataGridView_DWG1.Item(9, j).Value & vbCrLf) Then
                             Dim bool_ajouter_tenant As Boolean = True
                             ' A "/" value is never added as a tenant.
                             If DataGridView_DWG1.Item(9, j).Value = "/" Then
