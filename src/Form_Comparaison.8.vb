@@ -79,6 +79,9 @@ Partial Public Class Form_Comparaison
                     bool_annuler_verification = False
 
                     Vérifier_Deux_datagridview(DataGridView_DWG1, DataGridView_DWG2, STR_VAR_Name_Colonne_REPERE_DWG1, STR_VAR_Name_Colonne_REPERE_DWG2, -1, "Column_attributs_DWG1", "Column_attributs_DWG2")
+                Else
+                    Form_Plugins_CAD_V2.Maj_texte_information_logiciel(Lang.R("Impossible d'ouvrir le fichier ") & OpenFileDialog_DWG.FileNames(x_), Form_Plugins_CAD_V2.Type_Couleur_texte.Rouge)
+                    Continue For
                 End If
             End Using
 
@@ -96,6 +99,7 @@ Partial Public Class Form_Comparaison
             Form_Plugins_CAD_V2.Maj_texte_information_logiciel(Lang.R("Fichier ") & OpenFileDialog_DWG.FileNames(x_) & " - OK", Form_Plugins_CAD_V2.Type_Couleur_texte.Vert)
             Form_Plugins_CAD_V2.Maj_texte_information_logiciel("↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑↑", Form_Plugins_CAD_V2.Type_Couleur_texte.Vert)
         Next
+        int_row_en_cours_verification = OpenFileDialog_DWG.FileNames.Count
 
     End Sub
 #Region "BUTTON"
