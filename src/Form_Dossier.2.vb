@@ -13,6 +13,7 @@ Partial Public Class Form_Dossier
 
         ' Reset first so every early exit returns Nothing unless a value was read.
         Str_TextBox = Nothing
+        Dim Valeur_lue As Boolean = False
         Dim values() As String = Str_Nom_colonne.Split("\"c)
 
         Dim foundColumn As String = Nothing
@@ -48,7 +49,8 @@ Partial Public Class Form_Dossier
                                         ' comparison; cells of any other colour are ignored.
                                         If Form_Plugins_CAD_V2.DataGridView_DWG_BD1.Item(Str_Nom_2, x1).Style.BackColor = Color.White Then
                                             Dim DRANERO_Texte As String = Form_Plugins_CAD_V2.DataGridView_DWG_BD1.Item(Str_Nom_2, x1).Value
-                                            If Str_TextBox Is Nothing Then
+                                            If Not Valeur_lue Then
+                                                Valeur_lue = True
                                                 Str_TextBox = DRANERO_Texte
                                             Else
                                                 If Str_TextBox <> DRANERO_Texte Then
@@ -77,6 +79,7 @@ Partial Public Class Form_Dossier
     ''' </summary>
     Private Sub Lecture_des_valeurs_pour_importation(ByVal Str_Nom_colonne As String, ByRef Str_TextBox As String)
         Str_TextBox = Nothing
+        Dim Valeur_lue As Boolean = False
         Dim values() As String = Str_Nom_colonne.Split("\"c)
 
         Dim foundColumn As String = Nothing
@@ -95,8 +98,9 @@ Partial Public Class Form_Dossier
                 If Form_Plugins_CAD_V2.DataGridView_DWG_BD2.Columns.Contains(Str_Nom_2) Then
                     If Form_Plugins_CAD_V2.DataGridView_DWG_BD2.Item(Str_Nom_2, x1).Style.BackColor = Color.White Then
                         Dim DRANERO_Texte As String = Form_Plugins_CAD_V2.DataGridView_DWG_BD2.Item(Str_Nom_2, x1).Value
-                        If Str_TextBox Is Nothing Then
+                        If Not Valeur_lue Then
                             'premiére fois que l’on traite un truc 
+                            Valeur_lue = True
                             Str_TextBox = DRANERO_Texte
                         Else
                             If Str_TextBox <> DRANERO_Texte Then
