@@ -22,7 +22,7 @@ Partial Public Class Form_Dossier
 
                 DataGridView_Indice.Item(j, i).ReadOnly = False
 
-                DataGridView_Indice.Item("Column_Indice", 8).Style.BackColor = Color.White
+                DataGridView_Indice.Item(j, i).Style.BackColor = Color.White
 
                 DataGridView_Indice.Item(j, i).Value = Nothing
 
@@ -451,7 +451,9 @@ Partial Public Class Form_Dossier
         ' This is the same order as in Load_info: clear, then lock cells from the attributes
         ' present, then read the values.
         Reset_valeurs()
+        bool_en_cours_import = True
         Activer_TextBox_Selon_Colonne()
         lecteur_des_données()
+        bool_en_cours_import = False
     End Sub
 End Class
