@@ -30,9 +30,10 @@ Partial Public Class Form_25904
         Dim Bool_outils_ok As Boolean = True
 
         If Form_Plugins_CAD_V2.Str_mon_dossier_plugins = "" Then
-            Dim my_settings As New Dialog_Paramétre
+            Using my_settings As New Dialog_Paramétre
 
             my_settings.ShowDialog()
+            End Using
 
             ' If the dialog still leaves the folder unset, the function returns False and the
             ' block list is not loaded.

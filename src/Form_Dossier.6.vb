@@ -232,8 +232,9 @@ Partial Public Class Form_Dossier
     Private Function Iniatliser_Paramétre() As Boolean
         Iniatliser_Paramétre = True
         If Form_Plugins_CAD_V2.Str_mon_dossier_plugins = "" Then
-            Dim Dialog_Paramétre As New Dialog_Paramétre()
-            Dialog_Paramétre.ShowDialog()
+            Using Dialog_Paramétre As New Dialog_Paramétre()
+                Dialog_Paramétre.ShowDialog()
+            End Using
             ' Si le chemin est toujours vide, annuler l'exploration
             If String.IsNullOrWhiteSpace(Form_Plugins_CAD_V2.Str_mon_dossier_plugins) Then
                 MsgBox(Lang.R("Dossier fonction introuvable merci de définir votre dossier fonction, ouverture paramétre annulé"))
