@@ -84,7 +84,7 @@ Partial Public Class Form_Dossier
     Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles ToolStripButton1.Click
 
 
-        Dim dlg3 = New Dialog_Changer_Indice
+        Using dlg3 = New Dialog_Changer_Indice
 
         ' The revision update runs only when the dialog returns OK. It receives this form and the
         ' dialog with the user's choices.
@@ -97,6 +97,7 @@ Partial Public Class Form_Dossier
             myChanger_Indice.Mise_a_jour_indice_traitement(Me, dlg3)
 
         End If
+        End Using
 
     End Sub
 
@@ -435,10 +436,11 @@ Partial Public Class Form_Dossier
 
         ElseIf e.KeyCode = Keys.Delete Then
 
-            ' In full-row or row-header selection mode, Delete removes whole rows. In every other
-            ' mode it only clears the values of the selected cells and the rows stay.
-            If DataGridView_Indice.SelectionMode = DataGridViewSelectionMode.FullRowSelect OrElse
-                    DataGridView_Indice.SelectionMode = DataGridViewSelectionMode.RowHeaderSelect Then
+            ' In full-row or row-header selection mode with whole rows selected, Delete removes
+            ' those rows. Otherwise it only clears the values of the selected cells and the rows stay.
+            If (DataGridView_Indice.SelectionMode = DataGridViewSelectionMode.FullRowSelect OrElse
+                    DataGridView_Indice.SelectionMode = DataGridViewSelectionMode.RowHeaderSelect) AndAlso
+                    DataGridView_Indice.SelectedRows.Count > 0 Then
                 ' Supprimer les lignes entières sélectionnées
                 For i As Integer = DataGridView_Indice.SelectedRows.Count - 1 To 0 Step -1
                     Dim row As DataGridViewRow = DataGridView_Indice.SelectedRows(i)
