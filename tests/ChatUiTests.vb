@@ -127,4 +127,24 @@ Public Class ChatUiTests
                   End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Question_interrompue_par_un_nouveau_chat_et_choix_hors_question()
+        Avec_chat(Sub(chat)
+                      Dim ancienne = chat.Ask("Quel format ?", {"DWG", "PDF"})
+                      Repondre(DialogResult.Yes)
+                      CType(Panneau(chat, 0).Controls(0), Button).PerformClick()
+                      Application.DoEvents()
+                      Assert.True(ancienne.IsCompleted)
+                      Assert.Equal("", ancienne.Result)
+                      ' la question suivante reçoit seule sa réponse
+                      Dim suivante = chat.Ask("Quel calque ?", {"0", "1"})
+                      Bouton(chat, "1").PerformClick()
+                      Assert.Equal("1", Attendre(suivante))
+                      ' un choix affiché hors question est noté une fois
+                      chat.AfficherChoix({"B"})
+                      Bouton(chat, "B").PerformClick()
+                      Assert.Equal({"bot:Quel calque ?", "user:1", "user:B"}, Journal(chat))
+                  End Sub)
+    End Sub
+
 End Class

@@ -400,6 +400,28 @@ Public Class FormComparaisonTests
     End Sub
 
     <Fact>
+    Public Sub J11_un_fichier_illisible_du_lot_est_signale_et_pas_dit_OK()
+        Dessin("f_ok.dwg", "C1|2.5", "C2|4", "C3|1.5")
+        File.WriteAllText(Chemin("illisible.dwg"), "pas un dessin")
+        Dim f1 = Ouvrir(SETUP, Sub(f)
+                                   Fichiers.Enqueue(String.Join(" ", {"f_ok.dwg", "illisible.dwg"}.Select(Function(n) """" & Chemin(n) & """")))
+                                   f.OuvrirPlusieursFichiersToolStripMenuItem.PerformClick()
+                               End Sub)
+        Assert.Contains("Impossible d'ouvrir le fichier " & Chemin("illisible.dwg"), Journal(f1))
+        Assert.DoesNotContain(Chemin("illisible.dwg") & " - OK", Journal(f1))
+    End Sub
+
+    <Fact>
+    Public Sub J7_sans_DWG_2_une_saisie_du_DWG_1_est_ecrite_dans_le_dessin()
+        Commande(Sub(f)
+                     f.CheckedListBox_liste_bloc_DWG1.SetItemChecked(f.CheckedListBox_liste_bloc_DWG1.Items.IndexOf("CABLE"), True)
+                     f.Button_actualiser_fichier_1.PerformClick()
+                     Saisir(f.DataGridView_DWG1, "C2", "SECTION", "9")
+                     Assert.Equal("9", Valeur(Principal.DWG1, "C2", "SECTION"))
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub J12_enregistrer_les_dessins()
         Ouvrir(SETUP, Sub(f)
                           Ouvrir_DWG2(f, "d2.dwg")
