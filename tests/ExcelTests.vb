@@ -101,7 +101,7 @@ Public Class ExcelTests
     End Function
 
     <Fact>
-    Public Sub J11_Export_puis_import_Excel_une_valeur_modifiee_dans_le_classeur_arrive_dans_le_dessin()
+    Public Sub Export_puis_import_Excel_une_valeur_modifiee_dans_le_classeur_arrive_dans_le_dessin()
         Fenetre(Sub(f)
                     Dim xlsx = Path.Combine(Dossier, "export.xlsx")
                     Dim h = Handle(f, "CAM_2")
@@ -129,7 +129,7 @@ Public Class ExcelTests
     End Sub
 
     <Fact>
-    Public Sub J12_Mise_a_jour_d_un_classeur_existant_seules_les_cellules_des_attributs_des_lignes_trouvees()
+    Public Sub Mise_a_jour_d_un_classeur_existant_seules_les_cellules_des_attributs_des_lignes_trouvees()
         Fenetre(Sub(f)
                     Dim xlsx = Path.Combine(Dossier, "liste.xlsx")
                     Dim h = Handle(f, "CAM_1")

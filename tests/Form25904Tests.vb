@@ -182,7 +182,7 @@ Public Class Form25904Tests
     '---------------------------------------------------------------- Jobs
 
     <Fact>
-    Public Sub J1_Ouverture_importe_les_blocs_de_la_liste_l_echelle_et_les_arbres()
+    Public Sub Ouverture_importe_les_blocs_de_la_liste_l_echelle_et_les_arbres()
         Fenetre(Sub(f)
                     ' Filtres exact, X*, *X, *X* ; XREF- et blocs hors liste écartés
                     Assert.Equal({"A_BADGE_B", "CAM_1", "CAM_2", "CAM_3", "PORTE_LECT", "TGBT"}, Visibles(f))
@@ -202,7 +202,7 @@ Public Class Form25904Tests
     End Sub
 
     <Fact>
-    Public Sub J2_Filtres_de_l_arbre()
+    Public Sub Filtres_de_l_arbre()
         Fenetre(Sub(f)
                     Dim tv = f.TreeView_TENANT
                     tv.SelectedNode = Noeud(tv.Nodes, "TENANT", "TGBT (1)", "TD1 (2)")
@@ -223,7 +223,7 @@ Public Class Form25904Tests
     End Sub
 
     <Fact>
-    Public Sub J3_Longueur_estimee_par_ligne()
+    Public Sub Longueur_estimee_par_ligne()
         Fenetre(Sub(f)
                     ' (|dx| + |dy|) / échelle + hauteur : TD1 (2000,500) -> CAM_2 (500,1000) = 2000/100 + 3
                     Assert.Equal(23, Ligne(f, "CAM_2").Cells("LONGUEUR_ESTIMATIVE").Value)
@@ -234,7 +234,7 @@ Public Class Form25904Tests
     End Sub
 
     <Fact>
-    Public Sub J4_Controles_cellules_rouges_et_message_au_clic()
+    Public Sub Controles_cellules_rouges_et_message_au_clic()
         Fenetre(Sub(f)
                     Dim c = Ligne(f, "A_BADGE_B").Cells("NOM_ABOUTISSANT")
                     Assert.True(Rouge(c))
@@ -274,7 +274,7 @@ Public Class Form25904Tests
     End Sub
 
     <Fact>
-    Public Sub J5_Edition_collage_coupe_et_propagation_ecrivent_l_attribut_dans_le_dessin()
+    Public Sub Edition_collage_coupe_et_propagation_ecrivent_l_attribut_dans_le_dessin()
         Fenetre(Sub(f)
                     Dim g = f.DataGridView_BD1
                     Dim db = Principale.DWG1
@@ -306,7 +306,7 @@ Public Class Form25904Tests
     End Sub
 
     <Fact>
-    Public Sub J6_Enregistrer_et_enregistrement_a_la_fermeture()
+    Public Sub Enregistrer_et_enregistrement_a_la_fermeture()
         Dim handle As String = Nothing
         Fenetre(Sub(f)
                     Dim c = Ligne(f, "CAM_2").Cells("METIER")
@@ -324,7 +324,7 @@ Public Class Form25904Tests
     End Sub
 
     <Fact>
-    Public Sub J7_Polylignes_de_cablage()
+    Public Sub Polylignes_de_cablage()
         Fenetre(Sub(f)
                     Repondre(DialogResult.Yes)
                     f.CréerLesPolylignesEntreLeToolStripMenuItem.PerformClick()
@@ -338,7 +338,7 @@ Public Class Form25904Tests
     End Sub
 
     <Fact>
-    Public Sub J8_Recherche_et_remise_a_zero()
+    Public Sub Recherche_et_remise_a_zero()
         Fenetre(Sub(f)
                     f.ToolStripTextBox_rechercher_Plugins.Text = "lect"
                     Assert.Equal({"PORTE_LECT"}, Visibles(f))
@@ -349,7 +349,7 @@ Public Class Form25904Tests
     End Sub
 
     <Fact>
-    Public Sub J9_Retirer_des_lignes_du_tableau_seulement()
+    Public Sub Retirer_des_lignes_du_tableau_seulement()
         Fenetre(Sub(f)
                     Dim g = f.DataGridView_BD1
                     Dim handle = Ligne(f, "CAM_1").Cells("DRANERO-HANDLE").Value
@@ -364,7 +364,7 @@ Public Class Form25904Tests
     End Sub
 
     <Fact>
-    Public Sub J10_Taille_des_colonnes()
+    Public Sub Taille_des_colonnes()
         Fenetre(Sub(f)
                     Dim col = f.DataGridView_BD1.Columns("NOM_ABOUTISSANT")
                     col.Width = 5
@@ -374,7 +374,7 @@ Public Class Form25904Tests
     End Sub
 
     <Fact>
-    Public Sub J12_Mise_a_jour_d_un_classeur_Excel()
+    Public Sub Mise_a_jour_d_un_classeur_Excel()
         Avec_faux_xdg_open(Sub(trace) Fenetre(Sub(f)
                                                   Dim xlsx = Path.Combine(Dossier, "maj.xlsx")
                                                   Dim handle = CStr(Ligne(f, "CAM_2").Cells("DRANERO-HANDLE").Value)
@@ -400,7 +400,7 @@ Public Class Form25904Tests
     End Sub
 
     <Fact>
-    Public Sub J13_Liste_des_blocs_enregistree_exportee_et_importee()
+    Public Sub Liste_des_blocs_enregistree_exportee_et_importee()
         Fenetre(Sub(f)
                     Dim cfg = Path.Combine(Dossier, "ZENTALOR-DOSSIER.INIPLS")
                     f.RichTextBox_les_blocs.Text = "TGBT" & vbLf & "CAM*"
@@ -421,7 +421,7 @@ Public Class Form25904Tests
     End Sub
 
     <Fact>
-    Public Sub J14_Ouvrir_le_modele_du_bloc_echelle()
+    Public Sub Ouvrir_le_modele_du_bloc_echelle()
         ' Le modèle copié à côté du programme porte le bloc DRANERO_ECHELLE (1:100, hauteur 3 m)
         Dim sortie = Path.GetDirectoryName(New Uri(GetType(Form_25904).Assembly.CodeBase).LocalPath)
         Dim modele = Path.Combine(sortie, "Resources", "BLOCS_ECHELLE.dwg")

@@ -195,7 +195,7 @@ Public Class FormComparaisonTests
 
 #Region "Travaux"
     <Fact>
-    Public Sub J1_la_commande_ouvre_la_fenetre_sur_le_DWG1_et_garde_la_configuration()
+    Public Sub la_commande_ouvre_la_fenetre_sur_le_DWG1_et_garde_la_configuration()
         Commande(Sub(f)
                      Assert.Same(f.TabPage_Parametre, f.TabControl_etude_electrique.SelectedTab)
                      Assert.Contains("CABLE", f.CheckedListBox_liste_bloc_DWG1.Items.Cast(Of String))
@@ -219,7 +219,7 @@ Public Class FormComparaisonTests
     End Sub
 
     <Fact>
-    Public Sub J2_choisir_les_blocs_et_la_correspondance_puis_verifier_un_lot()
+    Public Sub choisir_les_blocs_et_la_correspondance_puis_verifier_un_lot()
         Dessin("f_ok.dwg", "C1|2.5", "C2|4", "C3|1.5")
         Dessin("f_err.dwg", "C1|2.5", "C2|6", "C3|1.5")
         Commande(Sub(f)
@@ -253,7 +253,7 @@ Public Class FormComparaisonTests
     End Sub
 
     <Fact>
-    Public Sub J3_valider_et_analyser_les_parametres()
+    Public Sub valider_et_analyser_les_parametres()
         Dim f1 = Ouvrir(SETUP, Sub(f)
                                    Ouvrir_DWG2(f, "d2.dwg")
                                    f.TabControl_etude_electrique.SelectedTab = f.TabPage_Parametre
@@ -275,7 +275,7 @@ Public Class FormComparaisonTests
     End Sub
 
     <Fact>
-    Public Sub J4_ouvrir_le_DWG2()
+    Public Sub ouvrir_le_DWG2()
         Dim f1 = Ouvrir(SETUP, Sub(f) Ouvrir_DWG2(f, "d2.dwg"))
         Assert.Equal({"CABLE"}, f1.CheckedListBox_liste_bloc_DWG2.CheckedItems.Cast(Of String))
         ' Lignes alignées : C3 absent du DWG 2 y a une ligne grise non modifiable.
@@ -286,7 +286,7 @@ Public Class FormComparaisonTests
     End Sub
 
     <Fact>
-    Public Sub J5_comparer_et_colorer()
+    Public Sub comparer_et_colorer()
         Dim f1 = Ouvrir(SETUP, Sub(f)
                                    Ouvrir_DWG2(f, "d2.dwg")
                                    f.ToolStripButton4.PerformClick()
@@ -303,7 +303,7 @@ Public Class FormComparaisonTests
     End Sub
 
     <Fact>
-    Public Sub J6_les_tableaux_restent_alignes_au_tri()
+    Public Sub les_tableaux_restent_alignes_au_tri()
         Ouvrir(SETUP, Sub(f)
                           Ouvrir_DWG2(f, "d2.dwg")
                           f.DataGridView_DWG1.Sort(f.DataGridView_DWG1.Columns("REPERE"), ComponentModel.ListSortDirection.Descending)
@@ -316,7 +316,7 @@ Public Class FormComparaisonTests
     End Sub
 
     <Fact>
-    Public Sub J7_une_saisie_est_ecrite_dans_le_bloc_de_son_dessin()
+    Public Sub une_saisie_est_ecrite_dans_le_bloc_de_son_dessin()
         Dim f1 = Ouvrir(SETUP, Sub(f)
                                    Ouvrir_DWG2(f, "d2.dwg")
                                    Saisir(f.DataGridView_DWG1, "C2", "SECTION", "6")
@@ -331,7 +331,7 @@ Public Class FormComparaisonTests
     End Sub
 
     <Fact>
-    Public Sub J8_prendre_la_valeur_de_l_autre_fichier()
+    Public Sub prendre_la_valeur_de_l_autre_fichier()
         Ouvrir(SETUP, Sub(f)
                           Ouvrir_DWG2(f, "d2.dwg")
                           Dim g1 = f.DataGridView_DWG1
@@ -348,7 +348,7 @@ Public Class FormComparaisonTests
     End Sub
 
     <Fact>
-    Public Sub J9_effacer_les_lignes_introuvables()
+    Public Sub effacer_les_lignes_introuvables()
         Dim f1 = Ouvrir(SETUP, Sub(f)
                                    Ouvrir_DWG2(f, "d2.dwg")
                                    f.ToolStripButton2.PerformClick()
@@ -358,7 +358,7 @@ Public Class FormComparaisonTests
     End Sub
 
     <Fact>
-    Public Sub J10_doublons_et_cables_identiques_dans_le_DWG1()
+    Public Sub doublons_et_cables_identiques_dans_le_DWG1()
         Dessin("dup.dwg", "C1|2.5", "C1|4", "C2|4")
         Ouvrir_DWG1("dup.dwg")
         Dim f1 = Ouvrir(SETUP, Sub(f)
@@ -375,7 +375,7 @@ Public Class FormComparaisonTests
     End Sub
 
     <Fact>
-    Public Sub J11_verifier_plusieurs_fichiers_DWG2()
+    Public Sub verifier_plusieurs_fichiers_DWG2()
         Dessin("f_ok.dwg", "C1|2.5", "C2|4")
         Dessin("f_err.dwg", "C1|2.5", "C2|6")
         Dessin("f_ok2.dwg", "C1|2.5", "C2|4")
@@ -400,7 +400,7 @@ Public Class FormComparaisonTests
     End Sub
 
     <Fact>
-    Public Sub J11_un_fichier_illisible_du_lot_est_signale_et_pas_dit_OK()
+    Public Sub un_fichier_illisible_du_lot_est_signale_et_pas_dit_OK()
         Dessin("f_ok.dwg", "C1|2.5", "C2|4", "C3|1.5")
         File.WriteAllText(Chemin("illisible.dwg"), "pas un dessin")
         Dim f1 = Ouvrir(SETUP, Sub(f)
@@ -412,7 +412,7 @@ Public Class FormComparaisonTests
     End Sub
 
     <Fact>
-    Public Sub J7_sans_DWG_2_une_saisie_du_DWG_1_est_ecrite_dans_le_dessin()
+    Public Sub sans_DWG_2_une_saisie_du_DWG_1_est_ecrite_dans_le_dessin()
         Commande(Sub(f)
                      f.CheckedListBox_liste_bloc_DWG1.SetItemChecked(f.CheckedListBox_liste_bloc_DWG1.Items.IndexOf("CABLE"), True)
                      f.Button_actualiser_fichier_1.PerformClick()
@@ -422,7 +422,7 @@ Public Class FormComparaisonTests
     End Sub
 
     <Fact>
-    Public Sub J12_enregistrer_les_dessins()
+    Public Sub enregistrer_les_dessins()
         Ouvrir(SETUP, Sub(f)
                           Ouvrir_DWG2(f, "d2.dwg")
                           Ligne(f.DataGridView_DWG1, "C2").Cells("SECTION").Value = "5"
@@ -444,7 +444,7 @@ Public Class FormComparaisonTests
     End Sub
 
     <Fact>
-    Public Sub J13_le_texte_de_sauvegarde_est_cree_et_relu()
+    Public Sub le_texte_de_sauvegarde_est_cree_et_relu()
         Dim fichier = Chemin("plugin.dranero")
         Class_Plugins_FORM.FORM_PLUGINS_DRANERO_ETUDE.Str_save_etude = SETUP
         Commande(Sub(f)

@@ -232,7 +232,7 @@ Public Class FormDossierTests
 #End Region
 
     <Fact>
-    Public Sub J1_open_lists_sheets_in_reading_order_and_fills_fields()
+    Public Sub open_lists_sheets_in_reading_order_and_fills_fields()
         Ouvrir_dossier(Sub(f)
                            Assert.Equal("Outils Cartouche - " & Fichier_DWG, f.Text)
                            ' espace objet en ordre de lecture, puis les présentations
@@ -260,7 +260,7 @@ Public Class FormDossierTests
     End Sub
 
     <Fact>
-    Public Sub J2_choosing_one_sheet_shows_its_values()
+    Public Sub choosing_one_sheet_shows_its_values()
         Ouvrir_dossier(Sub(f)
                            Cocher_seul(f, 1)
                            Assert.Equal("P2", f.TextBox_N_PLAN.Text)
@@ -273,7 +273,7 @@ Public Class FormDossierTests
     End Sub
 
     <Fact>
-    Public Sub J3_field_edit_reaches_the_checked_sheets_in_the_drawing()
+    Public Sub field_edit_reaches_the_checked_sheets_in_the_drawing()
         Ouvrir_dossier(Sub(f)
                            Cocher_seul(f, 3) ' présentation "Plan RDC"
                            f.TextBox_Nom_societe.Text = "NOUVELLE"
@@ -285,7 +285,7 @@ Public Class FormDossierTests
     End Sub
 
     <Fact>
-    Public Sub J4_revision_table_edit_reaches_the_drawing()
+    Public Sub revision_table_edit_reaches_the_drawing()
         Ouvrir_dossier(Sub(f)
                            ' tous les folios cochés : la description de l'indice C va dans chacun
                            f.DataGridView_Indice.Item(f.Column_Description_Indice.Index, 2).Value = "Reprise"
@@ -297,7 +297,7 @@ Public Class FormDossierTests
     End Sub
 
     <Fact>
-    Public Sub J5_batch_numbers_sheets_and_fills_the_summary()
+    Public Sub batch_numbers_sheets_and_fills_the_summary()
         Ouvrir_dossier(Sub(f)
                            ' étapes par défaut sauf la création des présentations
                            f.CheckBox_maj_presentation.Checked = False
@@ -326,7 +326,7 @@ Public Class FormDossierTests
     End Sub
 
     <Fact>
-    Public Sub J5e_layouts_created_from_the_template_for_model_sheets()
+    Public Sub layouts_created_from_the_template_for_model_sheets()
         ' le modèle est lu à côté du programme (Application.StartupPath\Resources) : sous xunit, c'est le dossier de xunit
         Dim modele = Path.Combine(Path.GetDirectoryName(New Uri(GetType(FormDossierTests).Assembly.CodeBase).LocalPath), "Resources", "BLOCS_PLUGINS_CAD.dwg")
         Dim a_cote = Path.Combine(Application.StartupPath, "Resources", "BLOCS_PLUGINS_CAD.dwg")
@@ -354,7 +354,7 @@ Public Class FormDossierTests
     End Sub
 
     <Fact>
-    Public Sub J5f_pdf_of_the_layouts_in_tab_order()
+    Public Sub pdf_of_the_layouts_in_tab_order()
         Dim journal As String = ""
         Ouvrir_dossier(Sub(f)
                            f.ToolStripButton_décocher_all_traitement.PerformClick()
@@ -372,7 +372,7 @@ Public Class FormDossierTests
     End Sub
 
     <Fact>
-    Public Sub J6_designation_from_layout_name()
+    Public Sub designation_from_layout_name()
         Ouvrir_dossier(Sub(f) f.Repérer_désignation_egal_présentation())
         Dim a = Lire_attributs(Principale.DWG1)
         Assert.Equal("Plan RDC", a("P4")("DESIGNATION_1"))
@@ -381,7 +381,7 @@ Public Class FormDossierTests
     End Sub
 
     <Fact>
-    Public Sub J7_next_revision_index_through_the_dialog()
+    Public Sub next_revision_index_through_the_dialog()
         Ouvrir_dossier(Sub(f)
                            Using t As New Timer With {.Interval = 50}
                                AddHandler t.Tick, Sub()
@@ -420,7 +420,7 @@ Public Class FormDossierTests
     End Sub
 
     <Fact>
-    Public Sub J8_import_values_of_another_drawing()
+    Public Sub import_values_of_another_drawing()
         Dim autre = Path.Combine(Dossier, "autre.dwg")
         Creer_dessin(autre, "AUTRE")
         Ouvrir_dossier(Sub(f)
@@ -439,7 +439,7 @@ Public Class FormDossierTests
     End Sub
 
     <Fact>
-    Public Sub J10_mapping_settings_drag_drop_search_percent_saved_and_read_back()
+    Public Sub mapping_settings_drag_drop_search_percent_saved_and_read_back()
         Ouvrir_dossier(Sub(f)
                            Dim g = f.DataGridView_mes_cartouches
                            f.TabPageParametre.Parent.GetType().GetProperty("SelectedTab").SetValue(f.TabPageParametre.Parent, f.TabPageParametre)
@@ -477,7 +477,7 @@ Public Class FormDossierTests
     End Sub
 
     <Fact>
-    Public Sub J11_save_on_close_after_an_edit()
+    Public Sub save_on_close_after_an_edit()
         ' indices D à L rattachés à un attribut présent : aucune cellule grise ne reçoit de lettre au rafraîchissement
         Ecrire_parametres(Dossier, 90, "DEFGHIJKL".Select(Function(c) "Str_IND_" & c & "=IND_C").ToArray())
         Ouvrir_dossier(Sub(f)

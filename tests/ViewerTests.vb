@@ -4,7 +4,7 @@ Imports Plugins_CAD_V2
 Imports Teigha.DatabaseServices
 Imports Teigha.Geometry
 
-' Form_Viewer (issue 10), ouverte comme le programme l'ouvre : bouton "afficher DWG" de Form_25904 (commande
+' Form_Viewer, ouverte comme le programme l'ouvre : bouton "afficher DWG" de Form_25904 (commande
 ' DRANERO.DEV.ZENTALOR) sur un dessin de test fait par le stand-in Teigha (blocs dont la définition a une ligne et un cercle).
 Public Class ViewerTests
 
