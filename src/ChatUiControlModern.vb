@@ -103,7 +103,7 @@ Public Class ChatUiControlModern
     ' ===================== API publique =====================
     Public Sub Reinitialiser()
         pnlMessages.Controls.Clear()
-        pnlBoutons.Controls.Clear()
+        ViderBoutons()
         _currentRightHost = Nothing
         _log.Clear()
         Dim enCours = _questionEnCours

@@ -560,9 +560,7 @@ Partial Public Class Form_25904
 
         Else
             If My_Dialog_viewer.Visible = False Then
-                ' HandlePicked is unsubscribed, then subscribed again, so a single subscription remains.
-                RemoveHandler My_Dialog_viewer.HandlePicked, AddressOf OnViewerHandlePicked
-                AddHandler My_Dialog_viewer.HandlePicked, AddressOf OnViewerHandlePicked
+                ' HandlePicked keeps the single subscription made when the viewer was created.
                 My_Dialog_viewer.Show(Me)
             End If
         End If

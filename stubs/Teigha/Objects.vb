@@ -304,13 +304,10 @@ Namespace Teigha.DatabaseServices
                 Touch() : BigFont = value
             End Set
         End Property
-        Public Property IsShapeFile As Boolean
+        Public ReadOnly Property IsShapeFile As Boolean
             Get
                 Return ShapeFile
             End Get
-            Set(value As Boolean)
-                Touch() : ShapeFile = value
-            End Set
         End Property
         Public Property Font As Teigha.GraphicsInterface.FontDescriptor
             Get
