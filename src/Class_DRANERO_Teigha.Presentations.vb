@@ -256,13 +256,29 @@ Partial Public Class Class_DRANERO_Teigha
     End Sub
 
     ''' <summary>
-    ''' Runs the same three passes as Création_une_presentation, but copies the template inside the
-    ''' first pass.
+    ''' Copies the landscape or portrait template sheet under Str_Nom_Folio, then runs the same three
+    ''' passes as Création_une_presentation.
     ''' </summary>
     Public Sub ARCHIVE_Création_une_presentation(db As Database, ByRef lm As LayoutManager, Str_Nom_Folio As String, Bounding_bloc() As Double, Int_pourcentage As Integer)
 
         ' Declaration des variables
-        Dim Booleanl_landscape As Boolean = False
+        Dim Booleanl_landscape As Boolean = Math.Abs(Bounding_bloc(2) - Bounding_bloc(0)) >= Math.Abs(Bounding_bloc(3) - Bounding_bloc(1))
+
+        If Booleanl_landscape Then
+            Try
+                lm.CopyLayout("MODEL-LANDSCAPE", Str_Nom_Folio)
+            Catch ex As Teigha.Runtime.Exception
+                MsgBox(Lang.R("Présentation MODEL introuvable ") & ex.Message)
+                Exit Sub
+            End Try
+        Else
+            Try
+                lm.CopyLayout("MODEL-PORTRAIT", Str_Nom_Folio)
+            Catch ex As Teigha.Runtime.Exception
+                MsgBox(Lang.R("Présentation MODEL introuvable ") & ex.Message)
+                Exit Sub
+            End Try
+        End If
 
         Using tr = db.TransactionManager.StartTransaction()
             Using layouts As DBDictionary =
@@ -270,8 +286,6 @@ Partial Public Class Class_DRANERO_Teigha
                             GetObject(OpenMode.ForRead, False, True)
                 Dim entry As DBDictionaryEntry
                 For Each entry In layouts
-                    ' The template copy is attempted only when a layout named Str_Nom_Folio is
-                    ' already in the dictionary.
                     If entry.Key = Str_Nom_Folio Then
                         Dim TEMP_Xmin_bloc As Double = Bounding_bloc(0)
                         Dim TEMP_Ymin_bloc As Double = Bounding_bloc(1)
@@ -299,21 +313,7 @@ Partial Public Class Class_DRANERO_Teigha
                                     psv = PlotSettingsValidator.Current
 
                                     If Booleanl_landscape Then
-                                        Try
-                                            lm.CopyLayout("MODEL-PORTRAIT", Str_Nom_Folio)
-                                        Catch ex As Teigha.Runtime.Exception
-                                            MsgBox(Lang.R("Présentation MODEL introuvable ") & ex.Message)
-                                            ' Exit Sub leaves the Using blocks, which disposes the
-                                            ' transaction without committing it.
-                                            Exit Sub
-                                        End Try
                                     Else
-                                        Try
-                                            lm.CopyLayout("MODEL-LANDSCAPE", Str_Nom_Folio)
-                                        Catch ex As Teigha.Runtime.Exception
-                                            MsgBox(Lang.R("Présentation MODEL introuvable ") & ex.Message)
-                                            Exit Sub
-                                        End Try
                                     End If
                                 Catch
                                 End Try

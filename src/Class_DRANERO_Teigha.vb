@@ -420,9 +420,9 @@ Partial Public Class Class_DRANERO_Teigha
             ' The layout is created before the deletions so that a paper layout remains once the
             ' others are removed. Names are compared in upper case, so "Model" and "DRANERO BRASANIX"
             ' are kept in any case.
-            lm.CreateLayout("DRANERO BRASANIX")
+            If Not lm.LayoutExists("DRANERO BRASANIX") Then lm.CreateLayout("DRANERO BRASANIX")
             Using dicLayout As DBDictionary = db.LayoutDictionaryId.GetObject(OpenMode.ForRead, False, True)
-                For Each pair As DBDictionaryEntry In dicLayout
+                For Each pair As DBDictionaryEntry In dicLayout.Cast(Of DBDictionaryEntry)().ToList()
                     If pair.Key.ToUpper = "MODEL" Then
                     ElseIf pair.Key.ToUpper = "DRANERO BRASANIX" Then
                     Else
@@ -505,7 +505,7 @@ Partial Public Class Class_DRANERO_Teigha
                                     isFirst = False
                                 Else
                                     Using pVP As Viewport = id.GetObject(OpenMode.ForRead, False, True)
-                                        ' empty block. pVP not used here
+                                        ext.AddExtents(pVP.GeometricExtents)
                                     End Using
                                 End If
                             Next

@@ -144,13 +144,17 @@ Partial Public Class Form_Comparaison
                                 Try
                                     My_Datagridview(Str_colonne_unique, j).Value = My_Datagridview.Item(DataGridView_correspondance.Item(Int_Colonne_unique, i).Value, j).Value
                                 Catch
-                                    ' When the first attribute lookup fails, its tick is cleared.
+                                    ' When an attribute lookup fails, its tick is cleared.
                                     ' That attribute is then skipped by every later row and every
                                     ' later call.
                                     DataGridView_correspondance("Column_Unique", i).Value = False
                                 End Try
                             Else
-                                My_Datagridview(Str_colonne_unique, j).Value = My_Datagridview(Str_colonne_unique, j).Value & "-" & My_Datagridview.Item(DataGridView_correspondance.Item(Int_Colonne_unique, i).Value, j).Value
+                                Try
+                                    My_Datagridview(Str_colonne_unique, j).Value = My_Datagridview(Str_colonne_unique, j).Value & "-" & My_Datagridview.Item(DataGridView_correspondance.Item(Int_Colonne_unique, i).Value, j).Value
+                                Catch
+                                    DataGridView_correspondance("Column_Unique", i).Value = False
+                                End Try
                             End If
                         End If
                     End If

@@ -468,6 +468,10 @@ Public Class FormComparaisonTests
         Dim f1 = Ouvrir(deux, Sub(f) Ouvrir_DWG2(f, "d2.dwg"))
         Assert.Equal({"C1-2.5", "C2-4", "C3-1.5"}, Cles(f1.DataGridView_DWG1, "DRANERO-REPERE_UNIQUE_DWG1").Take(3))
         Assert.Equal("Introuvable", Etat(f1.DataGridView_DWG1, "C2"))
+        ' un second attribut coché que le DWG 2 n'a pas : sa coche est ôtée et la clé garde le premier
+        Dim absent = Ouvrir(deux.Replace("#DATA-3#SECTION", "#DATA-3#TYPE"), Sub(f) Ouvrir_DWG2(f, "d2.dwg"))
+        Assert.Equal(False, absent.DataGridView_correspondance("Column_Unique", 1).Value)
+        Assert.Equal("C2", Ligne(absent.DataGridView_DWG2, "C2").Cells("DRANERO-REPERE_UNIQUE_DWG2").Value)
 
         Dim une = String.Join(vbCrLf, "V0.1", "", "1", "#DWG1#CABLE", "#DWG2#CABLE", "#DATA-1#True", "#DATA-2#REPERE", "#DATA-3#REPERE")
         Dim f2 = Ouvrir(une, Sub(f) Ouvrir_DWG2(f, "d2.dwg"))

@@ -428,7 +428,44 @@ Public Class OperationsTests
             LayoutManager.Current.CreateLayout("MODEL-PORTRAIT")
             T.Suppresion_modele_presentation(F().lm1)
             Assert.Equal({"Model", "DRANERO BRASANIX"}, Presentations(db))
+            ' une zone plus large que haute prend le modèle paysage (celui qui porte le cercle)
+            Using tr = db.TransactionManager.StartTransaction()
+                Dim lay As Layout = tr.GetObject(LayoutManager.Current.CreateLayout("MODEL-LANDSCAPE"), OpenMode.ForRead)
+                Dim btr As BlockTableRecord = tr.GetObject(lay.BlockTableRecordId, OpenMode.ForWrite)
+                Dim c As New Circle(P(5, 5), Vector3d.ZAxis, 2)
+                btr.AppendEntity(c) : tr.AddNewlyCreatedDBObject(c, True)
+                tr.Commit()
+            End Using
+            LayoutManager.Current.CreateLayout("MODEL-PORTRAIT")
+            T.ARCHIVE_Création_une_presentation(db, F().lm1, "Folio A", {0.0, 0, 400, 100}, 90)
+            Using tr = db.TransactionManager.StartTransaction()
+                Dim d As DBDictionary = tr.GetObject(db.LayoutDictionaryId, OpenMode.ForRead)
+                Dim lay As Layout = tr.GetObject(d.GetAt("Folio A"), OpenMode.ForRead)
+                Assert.Equal({"Circle"}, Contenu_ouvert(tr, lay.BlockTableRecordId).Select(Function(e) e.GetType().Name).ToArray())
+            End Using
+            ' un second effacement, la présentation DRANERO BRASANIX déjà là
+            T.Effacer_All_presentation(db)
+            Assert.Equal({"Model", "DRANERO BRASANIX"}, Presentations(db))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Zoom_extents_of_a_paper_layout_covers_its_viewports()
+        Dim db = Ouvrir(Creer_dessin("vue"))
+        F().lm1.CurrentLayout = "Layout1"
+        Dim general As New Viewport With {.CenterPoint = P(200, 150), .Width = 420, .Height = 297}
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim btr As BlockTableRecord = tr.GetObject(db.CurrentSpaceId, OpenMode.ForWrite)
+            For Each vp In {general, New Viewport With {.CenterPoint = P(100, 100), .Width = 100, .Height = 50}}
+                btr.AppendEntity(vp) : tr.AddNewlyCreatedDBObject(vp, True)
+            Next
+            tr.Commit()
+        End Using
+        Using T As New Class_DRANERO_Teigha, device As New Teigha.GraphicsSystem.LayoutHelperDevice()
+            T.Modification_View_Extents_et_save_localisation_view(db, device)
+        End Using
+        ' l'étendue part de l'origine et couvre la seconde fenêtre : (0,0)-(150,125)
+        Assert.Equal(New Point2d(75, 62.5), general.ViewCenter)
     End Sub
 
     <Fact>
