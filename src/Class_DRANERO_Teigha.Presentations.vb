@@ -264,21 +264,12 @@ Partial Public Class Class_DRANERO_Teigha
         ' Declaration des variables
         Dim Booleanl_landscape As Boolean = Math.Abs(Bounding_bloc(2) - Bounding_bloc(0)) >= Math.Abs(Bounding_bloc(3) - Bounding_bloc(1))
 
-        If Booleanl_landscape Then
-            Try
-                lm.CopyLayout("MODEL-LANDSCAPE", Str_Nom_Folio)
-            Catch ex As Teigha.Runtime.Exception
-                MsgBox(Lang.R("Présentation MODEL introuvable ") & ex.Message)
-                Exit Sub
-            End Try
-        Else
-            Try
-                lm.CopyLayout("MODEL-PORTRAIT", Str_Nom_Folio)
-            Catch ex As Teigha.Runtime.Exception
-                MsgBox(Lang.R("Présentation MODEL introuvable ") & ex.Message)
-                Exit Sub
-            End Try
-        End If
+        Try
+            lm.CopyLayout(If(Booleanl_landscape, "MODEL-LANDSCAPE", "MODEL-PORTRAIT"), Str_Nom_Folio)
+        Catch ex As Teigha.Runtime.Exception
+            MsgBox(Lang.R("Présentation MODEL introuvable ") & ex.Message)
+            Exit Sub
+        End Try
 
         Using tr = db.TransactionManager.StartTransaction()
             Using layouts As DBDictionary =
